@@ -414,13 +414,13 @@ Friend Module MySQL
             Dim INSERT_String As String = ""
             Select Case Art
                 Case frmMain.Art.Auftrag
-                    INSERT_String = "insert into ntermin (Keyfield, Starttime, Endtime, Subject, Mitarbeiter, XMitarbeiter, Notes, Auftrag, AFS_CHANGE_LOG) VALUES (@Keyfield, @Starttime, @Endtime, @Subject, @Mitarbeiter2, @Mitarbeiter, @Notes, @Auftrag, @Changelog)"
+                    INSERT_String = "insert into ntermin (Keyfield, Starttime, Endtime, Subject, XMitarbeiter, Mitarbeiter, Notes, Auftrag, AFS_CHANGE_LOG) VALUES (@Keyfield, @Starttime, @Endtime, @Subject, @Mitarbeiter2, @Mitarbeiter, @Notes, @Auftrag, @Changelog)"
                 Case frmMain.Art.Kunde
-                    INSERT_String = "insert into ntermin (Keyfield, Starttime, Endtime, Subject, Mitarbeiter, XMitarbeiter, Notes, Adresse, AFS_CHANGE_LOG) VALUES (@Keyfield, @Starttime, @Endtime, @Subject, @Mitarbeiter2, @Mitarbeiter, @Notes, @Adresse, @Changelog)"
+                    INSERT_String = "insert into ntermin (Keyfield, Starttime, Endtime, Subject, XMitarbeiter, Mitarbeiter, Notes, Adresse, AFS_CHANGE_LOG) VALUES (@Keyfield, @Starttime, @Endtime, @Subject, @Mitarbeiter2, @Mitarbeiter, @Notes, @Adresse, @Changelog)"
                 Case frmMain.Art.Position
-                    INSERT_String = "insert into ntermin (Keyfield, Starttime, Endtime, Subject, Mitarbeiter, XMitarbeiter, Notes, Position, AFS_CHANGE_LOG) VALUES (@Keyfield, @Starttime, @Endtime, @Subject, @Mitarbeiter2, @Mitarbeiter, @Notes, @Position, @Changelog)"
+                    INSERT_String = "insert into ntermin (Keyfield, Starttime, Endtime, Subject, XMitarbeiter, Mitarbeiter, Notes, Position, AFS_CHANGE_LOG) VALUES (@Keyfield, @Starttime, @Endtime, @Subject, @Mitarbeiter2, @Mitarbeiter, @Notes, @Position, @Changelog)"
                 Case Else
-                    INSERT_String = "insert into ntermin (Keyfield, Starttime, Endtime, Subject, Mitarbeiter, XMitarbeiter, Notes, AFS_CHANGE_LOG) VALUES (@Keyfield, @Starttime, @Endtime, @Subject, @Mitarbeiter2, @Mitarbeiter, @Notes, @Changelog)"
+                    INSERT_String = "insert into ntermin (Keyfield, Starttime, Endtime, Subject, XMitarbeiter, Mitarbeiter, Notes, AFS_CHANGE_LOG) VALUES (@Keyfield, @Starttime, @Endtime, @Subject, @Mitarbeiter2, @Mitarbeiter, @Notes, @Changelog)"
             End Select
 
 
