@@ -1,0 +1,93 @@
+-- Schema der Tabellen, die MySQL.vb (und MSSQL.vb) abfragt (MariaDB)
+CREATE TABLE IF NOT EXISTS mitarbeiter (
+  mitarbeiter INT NOT NULL PRIMARY KEY,
+  anmeldename VARCHAR(50) NOT NULL,
+  passwort VARCHAR(100) NULL,
+  vorname VARCHAR(100) NOT NULL DEFAULT '',
+  NAME VARCHAR(100) NOT NULL DEFAULT '',
+  `e-mail` VARCHAR(200) NULL,
+  UserGruppe VARCHAR(50) NULL,
+  art INT NOT NULL DEFAULT 0,
+  Sysop TINYINT(1) NOT NULL DEFAULT 0,
+  `Fremde Termine einsehen` TINYINT(1) NOT NULL DEFAULT 0,
+  `Fremde Termine bearbeiten` TINYINT(1) NOT NULL DEFAULT 0,
+  Einstellungen TINYINT(1) NOT NULL DEFAULT 0,
+  farbe INT NULL
+) DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE IF NOT EXISTS adressen (
+  adresse INT NOT NULL PRIMARY KEY,
+  nummer VARCHAR(50) NULL,
+  art INT NOT NULL DEFAULT 0,
+  mandant INT NOT NULL DEFAULT 1,
+  Anrede VARCHAR(50) NULL,
+  firma1 VARCHAR(200) NULL,
+  Firma2 VARCHAR(200) NULL,
+  vorname VARCHAR(100) NULL,
+  name VARCHAR(100) NULL,
+  Titel VARCHAR(50) NULL,
+  strasse VARCHAR(200) NULL,
+  plz VARCHAR(20) NULL,
+  ort VARCHAR(100) NULL,
+  Land VARCHAR(100) NULL,
+  Telefon VARCHAR(50) NULL,
+  Telefon2 VARCHAR(50) NULL,
+  Handy VARCHAR(50) NULL,
+  `E-Mail` VARCHAR(200) NULL
+) DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE IF NOT EXISTS auftrag_art (
+  art INT NOT NULL PRIMARY KEY,
+  bezeichnung VARCHAR(100) NULL
+) DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE IF NOT EXISTS auftrag (
+  auftrag INT NOT NULL PRIMARY KEY,
+  vorgangsnummer VARCHAR(50) NULL,
+  vorgangsdatum DATETIME NULL,
+  betrag DECIMAL(12,2) NULL,
+  netto DECIMAL(12,2) NULL,
+  art INT NULL,
+  adresse1 INT NULL
+) DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE IF NOT EXISTS pos_art (
+  art INT NOT NULL PRIMARY KEY,
+  bezeichnung VARCHAR(100) NULL
+) DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE IF NOT EXISTS artikel (
+  artikel INT NOT NULL PRIMARY KEY,
+  Artikelnummer VARCHAR(50) NULL,
+  Bezeichnung VARCHAR(200) NULL,
+  Einheit VARCHAR(20) NULL
+) DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE IF NOT EXISTS positionen (
+  zaehler INT NOT NULL PRIMARY KEY,
+  auftrag INT NULL,
+  Pos INT NULL,
+  adresse INT NULL,
+  art INT NULL,
+  artikel INT NULL,
+  pbezeichnung VARCHAR(200) NULL,
+  bezeichnung VARCHAR(200) NULL,
+  anzahl DECIMAL(12,2) NULL,
+  Preis DECIMAL(12,2) NULL,
+  Rabatt DECIMAL(5,2) NULL
+) DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE IF NOT EXISTS ntermin (
+  ID INT NOT NULL AUTO_INCREMENT PRIMARY KEY,
+  Keyfield VARCHAR(50) NULL,
+  Starttime DATETIME NOT NULL,
+  Endtime DATETIME NOT NULL,
+  Subject VARCHAR(255) NULL,
+  Notes TEXT NULL,
+  Mitarbeiter INT NOT NULL,
+  XMitarbeiter VARCHAR(50) NULL,
+  Auftrag INT NULL,
+  Position INT NULL,
+  Adresse INT NULL,
+  AFS_CHANGE_LOG TEXT NULL
+) DEFAULT CHARSET=utf8mb4;
