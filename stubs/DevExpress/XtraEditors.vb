@@ -1,0 +1,750 @@
+' Stand-in for the DevExpress WinForms editors (XtraEditors: TextEdit, MemoEdit, DateEdit, TimeEdit, ComboBoxEdit, CheckEdit,
+' CheckedListBoxControl, LabelControl, SimpleButton and their Properties): own code on top of WinForms, written from the
+' calls in src/frmMain*.vb; only the members the program uses. Each editor is a control around one WinForms editor and
+' keeps its value in EditValue; the typed properties (Text, DateTime, Time, Checked, SelectedIndex) read and write it.
+
+Namespace DevExpress.XtraEditors.Controls
+
+    Public Enum ButtonPredefines
+        Combo
+    End Enum
+
+    Public Enum TextEditStyles
+        Standard
+        DisableTextEditor
+    End Enum
+
+    ''' <summary>A button of an editor (Combo: the drop-down button, which the wrapped WinForms editors bring along).</summary>
+    Public Class EditorButton
+        Friend ReadOnly Art As ButtonPredefines
+
+        Public Sub New(kind As ButtonPredefines)
+            Art = kind
+        End Sub
+    End Class
+
+End Namespace
+
+Namespace DevExpress.XtraEditors.Repository
+
+    ''' <summary>Settings of an editor (its Properties); each change reaches the editor at once, or at EndInit.</summary>
+    Public Class RepositoryItem
+        Implements ISupportInitialize
+        Private _nurLesen As Boolean, _init As Integer
+        Friend Geändert As Action
+
+        Public Sub New()
+            Appearance.Geändert = AddressOf Melden
+        End Sub
+
+        Public ReadOnly Property Appearance As New Utils.AppearanceObject()
+
+        Public Property [ReadOnly] As Boolean
+            Get
+                Return _nurLesen
+            End Get
+            Set(value As Boolean)
+                _nurLesen = value
+                Melden()
+            End Set
+        End Property
+
+        Protected Sub Melden()
+            If _init = 0 AndAlso Geändert IsNot Nothing Then Geändert()
+        End Sub
+
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+            _init += 1
+        End Sub
+
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+            _init = Math.Max(0, _init - 1)
+            Melden()
+        End Sub
+    End Class
+
+    Public Class RepositoryItemTextEdit
+        Inherits RepositoryItem
+        Private _länge As Integer
+
+        ''' <summary>Most characters the user may type; 0 = no limit.</summary>
+        Public Property MaxLength As Integer
+            Get
+                Return _länge
+            End Get
+            Set(value As Integer)
+                _länge = value
+                Melden()
+            End Set
+        End Property
+    End Class
+
+    Public Class RepositoryItemButtonEdit
+        Inherits RepositoryItemTextEdit
+        Private _stil As Controls.TextEditStyles
+
+        Public ReadOnly Property Buttons As New Utils.Sammlung(Of Controls.EditorButton)
+
+        ''' <summary>DisableTextEditor: the value can only be picked, not typed.</summary>
+        Public Property TextEditStyle As Controls.TextEditStyles
+            Get
+                Return _stil
+            End Get
+            Set(value As Controls.TextEditStyles)
+                _stil = value
+                Melden()
+            End Set
+        End Property
+    End Class
+
+    Public Class RepositoryItemComboBox
+        Inherits RepositoryItemButtonEdit
+        Public ReadOnly Property Items As New Utils.Sammlung(Of Object)
+    End Class
+
+    Public Class RepositoryItemTimeEdit
+        Inherits RepositoryItemButtonEdit
+    End Class
+
+    Public Class RepositoryItemDateEdit
+        Inherits RepositoryItemButtonEdit
+        ''' <summary>Settings of the time part of the drop-down calendar.</summary>
+        Public ReadOnly Property CalendarTimeProperties As New RepositoryItemTimeEdit()
+    End Class
+
+    Public Class RepositoryItemCheckEdit
+        Inherits RepositoryItem
+        Private _caption As String = ""
+
+        Public Property Caption As String
+            Get
+                Return _caption
+            End Get
+            Set(value As String)
+                _caption = value
+                Melden()
+            End Set
+        End Property
+    End Class
+
+End Namespace
+
+Namespace DevExpress.XtraEditors
+
+    Public Enum ImageLocation
+        [Default]
+        MiddleLeft
+    End Enum
+
+    Public Enum ImageAlignToText
+        None
+        TopCenter
+    End Enum
+
+    ''' <summary>Base of the editors: a control around one WinForms editor (Editor) that holds the value (EditValue).</summary>
+    Public MustInherit Class BaseEdit
+        Inherits Control
+        Private _wert As Object
+        Private _schiebt As Boolean
+        Private ReadOnly _eigenschaften As Repository.RepositoryItem
+        Friend ReadOnly Editor As Control
+
+        Public Event EditValueChanged As EventHandler
+
+        Protected Sub New(editor As Control, eigenschaften As Repository.RepositoryItem)
+            Me.Editor = editor
+            _eigenschaften = eigenschaften
+            eigenschaften.Geändert = AddressOf Anwenden
+            editor.Dock = DockStyle.Fill
+            Controls.Add(editor)
+            AddHandler editor.TextChanged, Sub(s, e) OnTextChanged(e)
+            AddHandler editor.KeyDown, Sub(s, e) OnKeyDown(e)
+            AddHandler editor.KeyUp, Sub(s, e) OnKeyUp(e)
+            AddHandler editor.KeyPress, Sub(s, e) OnKeyPress(e)
+            Size = New Size(100, 20)
+        End Sub
+
+        Public ReadOnly Property Properties As Repository.RepositoryItem
+            Get
+                Return _eigenschaften
+            End Get
+        End Property
+
+        ''' <summary>The layout control whose style the editor follows (kept for the designer).</summary>
+        Public Property StyleController As Object
+
+        Public Property EditValue As Object
+            Get
+                Return _wert
+            End Get
+            Set(value As Object)
+                value = Normalisieren(value)
+                If Object.Equals(value, _wert) Then Return
+                _wert = value
+                _schiebt = True
+                Try
+                    Anzeigen()
+                Finally
+                    _schiebt = False
+                End Try
+                OnEditValueChanged(EventArgs.Empty)
+            End Set
+        End Property
+
+        ''' <summary>The text shown; setting it sets EditValue.</summary>
+        Public Overrides Property Text As String
+            Get
+                Return If(Editor Is Nothing, MyBase.Text, Editor.Text)
+            End Get
+            Set(value As String)
+                If Editor Is Nothing Then MyBase.Text = value Else EditValue = value
+            End Set
+        End Property
+
+        ''' <summary>Brings a value into the editor's form (DBNull counts as empty).</summary>
+        Protected Overridable Function Normalisieren(wert As Object) As Object
+            Return If(TypeOf wert Is DBNull, Nothing, wert)
+        End Function
+
+        ''' <summary>Shows EditValue in the editor.</summary>
+        Protected MustOverride Sub Anzeigen()
+
+        ''' <summary>Takes a value the user entered in the editor.</summary>
+        Protected Sub Übernehmen(wert As Object)
+            If _schiebt Then Return
+            wert = Normalisieren(wert)
+            If Object.Equals(wert, _wert) Then Return
+            _wert = wert
+            OnEditValueChanged(EventArgs.Empty)
+        End Sub
+
+        Protected Overridable Sub OnEditValueChanged(e As EventArgs)
+            RaiseEvent EditValueChanged(Me, e)
+        End Sub
+
+        ''' <summary>Applies Properties to the editor.</summary>
+        Friend Overridable Sub Anwenden()
+            Dim farbe = _eigenschaften.Appearance.Hintergrund
+            If Not farbe.IsEmpty Then Editor.BackColor = farbe
+        End Sub
+
+        Protected Overrides Sub OnGotFocus(e As EventArgs)
+            MyBase.OnGotFocus(e)
+            Editor.Focus()
+        End Sub
+    End Class
+
+    Public Class TextEdit
+        Inherits BaseEdit
+
+        Public Sub New()
+            Me.New(New TextBox(), New Repository.RepositoryItemTextEdit())
+            Anwenden()
+        End Sub
+
+        Protected Sub New(editor As Control, eigenschaften As Repository.RepositoryItemTextEdit)
+            MyBase.New(editor, eigenschaften)
+            If TypeOf editor Is TextBox Then AddHandler editor.TextChanged, Sub() Übernehmen(editor.Text)
+        End Sub
+
+        Public Shadows ReadOnly Property Properties As Repository.RepositoryItemTextEdit
+            Get
+                Return DirectCast(MyBase.Properties, Repository.RepositoryItemTextEdit)
+            End Get
+        End Property
+
+        Protected Overrides Sub Anzeigen()
+            Editor.Text = Convert.ToString(EditValue)
+        End Sub
+
+        Friend Overrides Sub Anwenden()
+            MyBase.Anwenden()
+            Dim box = TryCast(Editor, TextBox)
+            If box Is Nothing Then
+                Editor.Enabled = Not Properties.ReadOnly
+            Else
+                box.ReadOnly = Properties.ReadOnly
+                box.MaxLength = If(Properties.MaxLength > 0, Properties.MaxLength, 32767)
+            End If
+        End Sub
+    End Class
+
+    Public Class MemoEdit
+        Inherits TextEdit
+
+        Public Sub New()
+            MyBase.New(New TextBox With {.Multiline = True, .ScrollBars = ScrollBars.Vertical, .AcceptsReturn = True}, New Repository.RepositoryItemTextEdit())
+            Anwenden()
+        End Sub
+    End Class
+
+    ''' <summary>Drop-down list of Properties.Items; EditValue is the chosen item (or, with a text editor, the typed text).</summary>
+    Public Class ComboBoxEdit
+        Inherits TextEdit
+        Private _baut As Boolean
+
+        Public Event SelectedIndexChanged As EventHandler
+
+        Public Sub New()
+            MyBase.New(New ComboBox(), New Repository.RepositoryItemComboBox())
+            Properties.Items.Geändert = AddressOf ListeNeu
+            AddHandler Box.SelectedIndexChanged, AddressOf BoxGewählt
+            AddHandler Box.TextChanged, Sub()
+                                            If Not _baut AndAlso Box.SelectedIndex < 0 Then Übernehmen(If(Box.Text = "", Nothing, Box.Text))
+                                        End Sub
+            Anwenden()
+        End Sub
+
+        Private ReadOnly Property Box As ComboBox
+            Get
+                Return DirectCast(Editor, ComboBox)
+            End Get
+        End Property
+
+        Public Shadows ReadOnly Property Properties As Repository.RepositoryItemComboBox
+            Get
+                Return DirectCast(MyBase.Properties, Repository.RepositoryItemComboBox)
+            End Get
+        End Property
+
+        Public Property SelectedIndex As Integer
+            Get
+                Return Box.SelectedIndex
+            End Get
+            Set(value As Integer)
+                EditValue = If(value >= 0 AndAlso value < Properties.Items.Count, Properties.Items(value), Nothing)
+            End Set
+        End Property
+
+        Public Property SelectedItem As Object
+            Get
+                Return If(Box.SelectedIndex >= 0, Properties.Items(Box.SelectedIndex), Nothing)
+            End Get
+            Set(value As Object)
+                EditValue = value
+            End Set
+        End Property
+
+        Protected Overrides Sub Anzeigen()
+            Dim i = Properties.Items.IndexOf(EditValue)
+            Box.SelectedIndex = i
+            If i < 0 AndAlso Box.DropDownStyle = ComboBoxStyle.DropDown Then Box.Text = Convert.ToString(EditValue)
+        End Sub
+
+        Private Sub BoxGewählt(sender As Object, e As EventArgs)
+            If _baut Then Return
+            If Box.SelectedIndex >= 0 Then Übernehmen(Properties.Items(Box.SelectedIndex))
+            RaiseEvent SelectedIndexChanged(Me, e)
+        End Sub
+
+        ''' <summary>Fills the list anew from Properties.Items and shows EditValue again.</summary>
+        Private Sub ListeNeu()
+            _baut = True
+            Try
+                Box.Items.Clear()
+                For Each x In Properties.Items
+                    Box.Items.Add(If(x, ""))
+                Next
+                Anzeigen()
+            Finally
+                _baut = False
+            End Try
+        End Sub
+
+        Friend Overrides Sub Anwenden()
+            MyBase.Anwenden()
+            Dim stil = If(Properties.TextEditStyle = Global.DevExpress.XtraEditors.Controls.TextEditStyles.DisableTextEditor, ComboBoxStyle.DropDownList, ComboBoxStyle.DropDown)
+            If Box.DropDownStyle <> stil Then
+                _baut = True
+                Box.DropDownStyle = stil
+                Anzeigen()
+                _baut = False
+            End If
+        End Sub
+    End Class
+
+    ''' <summary>DateTimePicker that can be empty: then it shows nothing; Delete or Backspace empties it.</summary>
+    Friend Class DatumsFeld
+        Inherits DateTimePicker
+        Private ReadOnly _format As String
+        Private _leer As Boolean, _zeigt As Boolean
+
+        ''' <summary>The user entered a date (Nothing: emptied the field).</summary>
+        Friend Event Gewählt As Action(Of Object)
+
+        Friend Sub New(format As String, nurZeit As Boolean)
+            Me.Format = DateTimePickerFormat.Custom
+            _format = format
+            CustomFormat = format
+            ShowUpDown = nurZeit
+        End Sub
+
+        ''' <summary>Shows a value, or nothing for Nothing or a date the picker cannot show.</summary>
+        Friend Sub Zeigen(wert As Object)
+            _zeigt = True
+            Try
+                _leer = wert Is Nothing OrElse CDate(wert) < MinDate OrElse CDate(wert) > MaxDate
+                CustomFormat = If(_leer, " ", _format)
+                Value = If(_leer, Date.Today, CDate(wert))
+            Finally
+                _zeigt = False
+            End Try
+        End Sub
+
+        Public Overrides Property Text As String
+            Get
+                Return If(_leer, "", MyBase.Text)
+            End Get
+            Set(value As String)
+                MyBase.Text = value
+            End Set
+        End Property
+
+        Private Sub Melden(wert As Object)
+            _leer = wert Is Nothing
+            CustomFormat = If(_leer, " ", _format)
+            RaiseEvent Gewählt(wert)
+        End Sub
+
+        Protected Overrides Sub OnValueChanged(e As EventArgs)
+            MyBase.OnValueChanged(e)
+            If Not _zeigt Then Melden(Value)
+        End Sub
+
+        Protected Overrides Sub OnCloseUp(e As EventArgs)
+            MyBase.OnCloseUp(e)
+            If _leer Then Melden(Value)
+        End Sub
+
+        Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
+            MyBase.OnKeyDown(e)
+            If e.KeyCode = Keys.Delete OrElse e.KeyCode = Keys.Back Then Melden(Nothing)
+        End Sub
+
+        ''' <summary>Nothing for empty values, else the value as Date.</summary>
+        Friend Shared Function AlsDatum(wert As Object) As Object
+            If wert Is Nothing OrElse TypeOf wert Is DBNull OrElse (TypeOf wert Is String AndAlso CStr(wert).Trim() = "") Then Return Nothing
+            Return Convert.ToDateTime(wert)
+        End Function
+    End Class
+
+    ''' <summary>Date editor; EditValue is a Date or Nothing (empty).</summary>
+    Public Class DateEdit
+        Inherits TextEdit
+
+        Public Sub New()
+            MyBase.New(New DatumsFeld(Globalization.CultureInfo.CurrentCulture.DateTimeFormat.ShortDatePattern, False), New Repository.RepositoryItemDateEdit())
+            AddHandler DirectCast(Editor, DatumsFeld).Gewählt, AddressOf Übernehmen
+            Anzeigen()
+            Anwenden()
+        End Sub
+
+        Public Shadows ReadOnly Property Properties As Repository.RepositoryItemDateEdit
+            Get
+                Return DirectCast(MyBase.Properties, Repository.RepositoryItemDateEdit)
+            End Get
+        End Property
+
+        ''' <summary>The date, or Date.MinValue when empty.</summary>
+        Public Property DateTime As Date
+            Get
+                Return If(EditValue Is Nothing, Date.MinValue, CDate(EditValue))
+            End Get
+            Set(value As Date)
+                EditValue = value
+            End Set
+        End Property
+
+        Protected Overrides Function Normalisieren(wert As Object) As Object
+            Return DatumsFeld.AlsDatum(wert)
+        End Function
+
+        Protected Overrides Sub Anzeigen()
+            DirectCast(Editor, DatumsFeld).Zeigen(EditValue)
+        End Sub
+    End Class
+
+    ''' <summary>Time editor (HH:mm); EditValue is a Date whose time of day is shown, the date part is kept.</summary>
+    Public Class TimeEdit
+        Inherits TextEdit
+
+        Public Sub New()
+            MyBase.New(New DatumsFeld("HH:mm", True), New Repository.RepositoryItemTimeEdit())
+            AddHandler DirectCast(Editor, DatumsFeld).Gewählt, Sub(w)
+                                                                  Dim tag = If(EditValue Is Nothing, Date.Today, CDate(EditValue).Date)
+                                                                  Übernehmen(If(w Is Nothing, Nothing, tag + CDate(w).TimeOfDay))
+                                                              End Sub
+            Anzeigen()
+            Anwenden()
+        End Sub
+
+        Public Shadows ReadOnly Property Properties As Repository.RepositoryItemTimeEdit
+            Get
+                Return DirectCast(MyBase.Properties, Repository.RepositoryItemTimeEdit)
+            End Get
+        End Property
+
+        ''' <summary>The value; Date.MinValue when empty.</summary>
+        Public Property Time As Date
+            Get
+                Return If(EditValue Is Nothing, Date.MinValue, CDate(EditValue))
+            End Get
+            Set(value As Date)
+                EditValue = value
+            End Set
+        End Property
+
+        Protected Overrides Function Normalisieren(wert As Object) As Object
+            Return DatumsFeld.AlsDatum(wert)
+        End Function
+
+        Protected Overrides Sub Anzeigen()
+            DirectCast(Editor, DatumsFeld).Zeigen(If(EditValue Is Nothing, Nothing, Date.Today + CDate(EditValue).TimeOfDay))
+        End Sub
+    End Class
+
+    ''' <summary>Check box; EditValue is the Boolean state, Properties.Caption its text.</summary>
+    Public Class CheckEdit
+        Inherits BaseEdit
+
+        Public Event CheckedChanged As EventHandler
+
+        Public Sub New()
+            MyBase.New(New CheckBox(), New Repository.RepositoryItemCheckEdit())
+            AddHandler Box.CheckedChanged, Sub() Übernehmen(Box.Checked)
+            Size = New Size(75, 19)
+            EditValue = False
+            Anwenden()
+        End Sub
+
+        Private ReadOnly Property Box As CheckBox
+            Get
+                Return DirectCast(Editor, CheckBox)
+            End Get
+        End Property
+
+        Public Shadows ReadOnly Property Properties As Repository.RepositoryItemCheckEdit
+            Get
+                Return DirectCast(MyBase.Properties, Repository.RepositoryItemCheckEdit)
+            End Get
+        End Property
+
+        Public Property Checked As Boolean
+            Get
+                Return CBool(EditValue)
+            End Get
+            Set(value As Boolean)
+                EditValue = value
+            End Set
+        End Property
+
+        Public Overrides Property Text As String
+            Get
+                Return If(Editor Is Nothing, "", Properties.Caption)
+            End Get
+            Set(value As String)
+                If Editor IsNot Nothing Then Properties.Caption = value
+            End Set
+        End Property
+
+        Protected Overrides Function Normalisieren(wert As Object) As Object
+            Return Convert.ToBoolean(If(MyBase.Normalisieren(wert), False))
+        End Function
+
+        Protected Overrides Sub Anzeigen()
+            Box.Checked = CBool(EditValue)
+        End Sub
+
+        Protected Overrides Sub OnEditValueChanged(e As EventArgs)
+            MyBase.OnEditValueChanged(e)
+            RaiseEvent CheckedChanged(Me, e)
+        End Sub
+
+        Friend Overrides Sub Anwenden()
+            MyBase.Anwenden()
+            Box.Text = Properties.Caption
+            Box.AutoCheck = Not Properties.ReadOnly
+        End Sub
+    End Class
+
+    ''' <summary>An entry of a CheckedListBoxControl: a value shown by its description, with a check state.</summary>
+    Public Class CheckedListBoxItem
+        Friend Liste As CheckedListBoxControl
+        Friend Zustand As CheckState
+
+        Public Sub New(value As Object, description As String)
+            Me.Value = value
+            Me.Description = description
+        End Sub
+
+        Public Property Value As Object
+        Public Property Description As String
+
+        Public Property CheckState As CheckState
+            Get
+                Return Zustand
+            End Get
+            Set(value As CheckState)
+                Zustand = value
+                If Liste IsNot Nothing Then Liste.ZustandZeigen(Me)
+            End Set
+        End Property
+
+        Public Overrides Function ToString() As String
+            Return If(Description, Convert.ToString(Value))
+        End Function
+    End Class
+
+    Public Class CheckedListBoxItemCollection
+        Inherits Utils.Sammlung(Of CheckedListBoxItem)
+
+        Public Overloads Function Add(value As Object, description As String) As Integer
+            Add(New CheckedListBoxItem(value, description))
+            Return Count - 1
+        End Function
+    End Class
+
+    ''' <summary>List of entries with check boxes (a WinForms CheckedListBox; a click checks).</summary>
+    Public Class CheckedListBoxControl
+        Inherits Control
+        Implements ISupportInitialize
+        Private ReadOnly _liste As New CheckedListBox With {.Dock = DockStyle.Fill, .CheckOnClick = True, .IntegralHeight = False}
+        Private _baut As Boolean
+
+        Public Sub New()
+            Controls.Add(_liste)
+            Items.Aufgenommen = Sub(i) i.Liste = Me
+            Items.Geändert = AddressOf ListeNeu
+            Appearance.Geändert = Sub() If Appearance.Options.UseBackColor Then _liste.BackColor = Appearance.BackColor
+            AddHandler _liste.ItemCheck, Sub(s, e)
+                                             If Not _baut Then DirectCast(_liste.Items(e.Index), CheckedListBoxItem).Zustand = e.NewValue
+                                         End Sub
+        End Sub
+
+        Public ReadOnly Property Items As New CheckedListBoxItemCollection()
+        Public ReadOnly Property Appearance As New Utils.AppearanceObject()
+        Public Property StyleController As Object
+
+        ''' <summary>The checked entries.</summary>
+        Public ReadOnly Property CheckedItems As List(Of CheckedListBoxItem)
+            Get
+                Return Items.Where(Function(i) i.CheckState = CheckState.Checked).ToList()
+            End Get
+        End Property
+
+        Public Sub UnCheckAll()
+            For Each i In Items
+                i.CheckState = CheckState.Unchecked
+            Next
+        End Sub
+
+        Public Sub SetItemChecked(index As Integer, value As Boolean)
+            Items(index).CheckState = If(value, CheckState.Checked, CheckState.Unchecked)
+        End Sub
+
+        Friend Sub ZustandZeigen(i As CheckedListBoxItem)
+            Dim nr = _liste.Items.IndexOf(i)
+            If nr < 0 Then Return
+            _baut = True
+            _liste.SetItemCheckState(nr, i.CheckState)
+            _baut = False
+        End Sub
+
+        Private Sub ListeNeu()
+            _baut = True
+            _liste.Items.Clear()
+            For Each i In Items
+                _liste.Items.Add(i, i.CheckState)
+            Next
+            _baut = False
+        End Sub
+
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+            _liste.BeginUpdate()
+        End Sub
+
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+            _liste.EndUpdate()
+        End Sub
+    End Class
+
+    Public Class LabelControl
+        Inherits Label
+
+        Public Sub New()
+            AutoSize = True
+        End Sub
+
+        Public Property StyleController As Object
+    End Class
+
+    ''' <summary>Button with an optional image (ImageOptions).</summary>
+    Public Class SimpleButton
+        Inherits Button
+
+        Public Sub New()
+            ImageOptions = New SimpleButtonImageOptions(Me)
+        End Sub
+
+        Public ReadOnly Property ImageOptions As SimpleButtonImageOptions
+        Public Property StyleController As Object
+
+        ''' <summary>Raises Click while the button is enabled, even when it is not on screen (e.g. on a hidden tab page).</summary>
+        Public Shadows Sub PerformClick()
+            If Enabled Then OnClick(EventArgs.Empty)
+        End Sub
+    End Class
+
+    Public Class SimpleButtonImageOptions
+        Private ReadOnly _knopf As SimpleButton
+        Private _bild As Image, _ort As ImageLocation, _ausrichtung As ImageAlignToText
+
+        Friend Sub New(knopf As SimpleButton)
+            _knopf = knopf
+        End Sub
+
+        Public Property Image As Image
+            Get
+                Return _bild
+            End Get
+            Set(value As Image)
+                _bild = value
+                Anwenden()
+            End Set
+        End Property
+
+        ''' <summary>Where the image sits when ImageToTextAlignment is None.</summary>
+        Public Property Location As ImageLocation
+            Get
+                Return _ort
+            End Get
+            Set(value As ImageLocation)
+                _ort = value
+                Anwenden()
+            End Set
+        End Property
+
+        ''' <summary>TopCenter: the image above the text.</summary>
+        Public Property ImageToTextAlignment As ImageAlignToText
+            Get
+                Return _ausrichtung
+            End Get
+            Set(value As ImageAlignToText)
+                _ausrichtung = value
+                Anwenden()
+            End Set
+        End Property
+
+        Private Sub Anwenden()
+            _knopf.Image = _bild
+            If _ausrichtung = ImageAlignToText.TopCenter Then
+                _knopf.TextImageRelation = TextImageRelation.ImageAboveText
+                _knopf.ImageAlign = ContentAlignment.MiddleCenter
+            Else
+                _knopf.TextImageRelation = TextImageRelation.ImageBeforeText
+                _knopf.ImageAlign = ContentAlignment.MiddleLeft
+            End If
+        End Sub
+    End Class
+
+End Namespace
