@@ -13,4 +13,4 @@ mariadb terminplaner -e "INSERT INTO mitarbeiter (mitarbeiter, anmeldename, pass
   SELECT 1, 'admin', 'admin', 'Anna', 'Admin', 'admin@localhost', 0, 1, 1, 1, 1 FROM DUAL WHERE NOT EXISTS (SELECT 1 FROM mitarbeiter);"
 dotnet build src -c Release
 export PATH="$PWD/stubs/bin:$PATH" MONO_IOMAP=all
-exec xvfb-run -a -s "-screen 0 1280x800x24" mono src/bin/Release/net48/Terminplaner.exe "${1:-admin}" "${2:-admin}"
+exec xvfb-run -a -s "-screen 0 1600x1000x24" mono src/bin/Release/net48/Terminplaner.exe "${1:-admin}" "${2:-admin}"

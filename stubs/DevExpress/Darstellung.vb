@@ -10,56 +10,21 @@ Namespace DevExpress.Utils
         [Default]
     End Enum
 
-    ''' <summary>Colours of a part of a control; Options says which of them count. The owner hears of every change.</summary>
+    ''' <summary>Colours of a part of a control; Options says which count. The owner reads them at EndInit or when painting.</summary>
     Public Class AppearanceObject
-        Private _back As Color = Color.Empty
-        Friend Geändert As Action
-
-        Public Sub New()
-            Options = New AppearanceOptions(Me)
-        End Sub
-
-        Public ReadOnly Property Options As AppearanceOptions
-
         Public Property BackColor As Color
-            Get
-                Return _back
-            End Get
-            Set(value As Color)
-                _back = value
-                Melden()
-            End Set
-        End Property
+        Public ReadOnly Property Options As New AppearanceOptions()
 
         ''' <summary>The back colour when it is to be used, else Color.Empty.</summary>
         Friend ReadOnly Property Hintergrund As Color
             Get
-                Return If(Options.UseBackColor, _back, Color.Empty)
+                Return If(Options.UseBackColor, BackColor, Color.Empty)
             End Get
         End Property
-
-        Friend Sub Melden()
-            If Geändert IsNot Nothing Then Geändert()
-        End Sub
     End Class
 
     Public Class AppearanceOptions
-        Private ReadOnly _besitzer As AppearanceObject
-        Private _useBack As Boolean
-
-        Friend Sub New(besitzer As AppearanceObject)
-            _besitzer = besitzer
-        End Sub
-
         Public Property UseBackColor As Boolean
-            Get
-                Return _useBack
-            End Get
-            Set(value As Boolean)
-                _useBack = value
-                _besitzer.Melden()
-            End Set
-        End Property
     End Class
 
     ''' <summary>List with AddRange that tells its owner of every change (Geändert) and of each new element (Aufgenommen).</summary>
@@ -76,32 +41,24 @@ Namespace DevExpress.Utils
 
         Protected Overrides Sub InsertItem(index As Integer, item As T)
             MyBase.InsertItem(index, item)
-            If Aufgenommen IsNot Nothing Then Aufgenommen(item)
-            Melden()
-        End Sub
-
-        Protected Overrides Sub SetItem(index As Integer, item As T)
-            MyBase.SetItem(index, item)
-            If Aufgenommen IsNot Nothing Then Aufgenommen(item)
-            Melden()
+            Aufgenommen?.Invoke(item)
+            Geändert?.Invoke()
         End Sub
 
         Protected Overrides Sub RemoveItem(index As Integer)
             MyBase.RemoveItem(index)
-            Melden()
+            Geändert?.Invoke()
         End Sub
 
         Protected Overrides Sub ClearItems()
             MyBase.ClearItems()
-            Melden()
-        End Sub
-
-        Private Sub Melden()
-            If Geändert IsNot Nothing Then Geändert()
+            Geändert?.Invoke()
         End Sub
     End Class
 
     Friend Module Farben
+        Friend Const Einzeilig As TextFormatFlags = TextFormatFlags.VerticalCenter Or TextFormatFlags.EndEllipsis Or TextFormatFlags.SingleLine Or TextFormatFlags.NoPrefix
+
         ''' <summary>a with the given share of b mixed in.</summary>
         Friend Function Mischen(a As Color, b As Color, anteil As Double) As Color
             Return Color.FromArgb(CInt(a.R + (CInt(b.R) - a.R) * anteil), CInt(a.G + (CInt(b.G) - a.G) * anteil), CInt(a.B + (CInt(b.B) - a.B) * anteil))

@@ -1,7 +1,6 @@
-' Stand-in for the DevExpress forms and dialogs (XtraForm, XtraMessageBox, XtraInputBox, XtraSaveFileDialog,
-' XtraOpenFileDialog, WaitForm, SplashScreenManager): own code on top of WinForms, written from the calls in
-' src/frmMain*.vb; only the members the program uses. Each dialog has a test seam, the Shared field Antwort: when it is
-' set, the dialog is not shown and Antwort gives the answer instead.
+' Stand-in for the DevExpress forms and dialogs (XtraForm, XtraMessageBox, XtraInputBox, file dialogs, WaitForm,
+' SplashScreenManager): own code on top of WinForms, written from the calls in src/frmMain*.vb; only the members the
+' program uses. Test seam of each dialog: while the Shared field Antwort is set, it answers instead of the dialog.
 
 Namespace DevExpress.XtraEditors
 
@@ -16,7 +15,7 @@ Namespace DevExpress.XtraEditors
     End Class
 
     Public NotInheritable Class XtraMessageBox
-        ''' <summary>Test seam: gets the message text and returns the button "pressed".</summary>
+        ''' <summary>Gets the message text and returns the button "pressed".</summary>
         Public Shared Antwort As Func(Of String, DialogResult)
 
         Public Shared Function Show(text As String, caption As String, buttons As MessageBoxButtons, icon As MessageBoxIcon) As DialogResult
@@ -30,10 +29,9 @@ Namespace DevExpress.XtraEditors
     End Class
 
     Public NotInheritable Class XtraInputBox
-        ''' <summary>Test seam: gets the prompt and returns the text entered (Nothing = cancelled).</summary>
+        ''' <summary>Gets the prompt and returns the text entered (Nothing = cancelled).</summary>
         Public Shared Antwort As Func(Of String, String)
 
-        ''' <summary>Asks for a text in a modal dialog; Nothing when cancelled.</summary>
         Public Shared Function Show(prompt As String, title As String, defaultResponse As String) As String
             If Antwort IsNot Nothing Then Return Antwort(prompt)
             Using f As New XtraForm With {.Text = title, .FormBorderStyle = FormBorderStyle.FixedDialog, .MinimizeBox = False, .MaximizeBox = False,
@@ -49,89 +47,67 @@ Namespace DevExpress.XtraEditors
         End Function
     End Class
 
-    Friend Module Dateiwahl
-        ''' <summary>Shows the WinForms file dialog (or asks the seam); on OK the chosen name goes to name.</summary>
-        Friend Function DateidialogZeigen(dialog As FileDialog, antwort As Func(Of String, String), ByRef name As String, filter As String, titel As String) As DialogResult
-            Using dialog
-                If antwort IsNot Nothing Then
-                    Dim gewählt = antwort(titel)
-                    If gewählt Is Nothing Then Return DialogResult.Cancel
-                    name = gewählt
-                    Return DialogResult.OK
-                End If
-                dialog.Filter = If(filter, "")
-                dialog.FileName = If(name, "")
-                dialog.Title = If(titel, "")
+    ''' <summary>A WinForms file dialog; Antwort (one per dialog class) gets the Title and returns the file name or Nothing.</summary>
+    Public MustInherit Class XtraFileDialogBase(Of TDialog As {FileDialog, New})
+        Inherits Component
+        Public Shared Antwort As Func(Of String, String)
+
+        Public Property Filter As String
+        Public Property FileName As String
+        Public Property Title As String
+
+        Public Function ShowDialog() As DialogResult
+            If Antwort IsNot Nothing Then
+                Dim gewählt = Antwort(Title)
+                If gewählt Is Nothing Then Return DialogResult.Cancel
+                FileName = gewählt
+                Return DialogResult.OK
+            End If
+            Using dialog As New TDialog With {.Filter = If(Filter, ""), .FileName = If(FileName, ""), .Title = If(Title, "")}
                 Dim ergebnis = dialog.ShowDialog()
-                If ergebnis = DialogResult.OK Then name = dialog.FileName
+                If ergebnis = DialogResult.OK Then FileName = dialog.FileName
                 Return ergebnis
             End Using
         End Function
-    End Module
+    End Class
 
     Public Class XtraSaveFileDialog
-        Inherits Component
-        ''' <summary>Test seam: gets the Title and returns the file name chosen (Nothing = cancelled).</summary>
-        Public Shared Antwort As Func(Of String, String)
-
-        Public Property Filter As String
-        Public Property FileName As String
-        Public Property Title As String
-
-        Public Function ShowDialog() As DialogResult
-            Return DateidialogZeigen(New SaveFileDialog(), Antwort, FileName, Filter, Title)
-        End Function
+        Inherits XtraFileDialogBase(Of SaveFileDialog)
     End Class
 
     Public Class XtraOpenFileDialog
-        Inherits Component
-        ''' <summary>Test seam: gets the Title and returns the file name chosen (Nothing = cancelled).</summary>
-        Public Shared Antwort As Func(Of String, String)
-
-        Public Property Filter As String
-        Public Property FileName As String
-        Public Property Title As String
-
-        Public Function ShowDialog() As DialogResult
-            Return DateidialogZeigen(New OpenFileDialog(), Antwort, FileName, Filter, Title)
-        End Function
+        Inherits XtraFileDialogBase(Of OpenFileDialog)
     End Class
 
 End Namespace
 
 Namespace DevExpress.XtraWaitForm
 
-    ''' <summary>Small borderless form shown while the program works. Unless the derived form brings controls of its own,
-    ''' it shows the caption, the description and a running bar.</summary>
+    ''' <summary>Small borderless form shown while the program works.</summary>
     Public Class WaitForm
-        Inherits Global.DevExpress.XtraEditors.XtraForm
-        Private _titel As String = "Bitte warten", _beschreibung As String = "Wird geladen …"
-        Private _lblTitel, _lblBeschreibung As Label
+        Inherits XtraEditors.XtraForm
+        Private ReadOnly _titel As New Label With {.Text = "Bitte warten", .AutoSize = True, .Location = New Point(12, 10)}
+        Private ReadOnly _beschreibung As New Label With {.Text = "Wird geladen …", .AutoSize = True, .Location = New Point(12, 30)}
 
         Public Sub New()
             FormBorderStyle = FormBorderStyle.None
             ShowInTaskbar = False
-            StartPosition = FormStartPosition.Manual
             ClientSize = New Size(246, 73)
         End Sub
 
+        ''' <summary>Shows caption, description and a running bar, unless the derived form brings controls of its own.</summary>
         Protected Overrides Sub OnLoad(e As EventArgs)
-            If Controls.Count = 0 Then
-                _lblTitel = New Label With {.Text = _titel, .AutoSize = True, .Location = New Point(12, 10), .Font = New Font(Font, FontStyle.Bold)}
-                _lblBeschreibung = New Label With {.Text = _beschreibung, .AutoSize = True, .Location = New Point(12, 30)}
-                Controls.AddRange({_lblTitel, _lblBeschreibung, New ProgressBar With {.Style = ProgressBarStyle.Marquee, .Location = New Point(12, 52), .Size = New Size(ClientSize.Width - 24, 10)}})
-            End If
+            _titel.Font = New Font(Font, FontStyle.Bold)
+            If Controls.Count = 0 Then Controls.AddRange({_titel, _beschreibung, New ProgressBar With {.Style = ProgressBarStyle.Marquee, .Bounds = New Rectangle(12, 52, ClientSize.Width - 24, 10)}})
             MyBase.OnLoad(e)
         End Sub
 
         Public Overridable Sub SetCaption(caption As String)
-            _titel = caption
-            If _lblTitel IsNot Nothing Then _lblTitel.Text = caption
+            _titel.Text = caption
         End Sub
 
         Public Overridable Sub SetDescription(description As String)
-            _beschreibung = description
-            If _lblBeschreibung IsNot Nothing Then _lblBeschreibung.Text = description
+            _beschreibung.Text = description
         End Sub
 
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
@@ -150,7 +126,7 @@ Namespace DevExpress.XtraSplashScreen
         Private ReadOnly _eltern As Form, _typ As Type
         Private _form As Form
 
-        ''' <summary>useFadeIn/useFadeOut are accepted; the wait form appears and goes without fading.</summary>
+        ''' <summary>useFadeIn/useFadeOut are accepted; the form appears and goes without fading.</summary>
         Public Sub New(parentForm As Form, waitFormType As Type, useFadeIn As Boolean, useFadeOut As Boolean)
             _eltern = parentForm
             _typ = waitFormType
@@ -194,11 +170,6 @@ Namespace DevExpress.XtraSplashScreen
                                      f.Close()
                                  End Sub
             uhr.Start()
-        End Sub
-
-        Protected Overrides Sub Dispose(disposing As Boolean)
-            If disposing AndAlso _form IsNot Nothing AndAlso Not _form.IsDisposed Then _form.Close()
-            MyBase.Dispose(disposing)
         End Sub
     End Class
 

@@ -1,7 +1,7 @@
-' Stand-in for the DevExpress WinForms editors (XtraEditors: TextEdit, MemoEdit, DateEdit, TimeEdit, ComboBoxEdit, CheckEdit,
-' CheckedListBoxControl, LabelControl, SimpleButton and their Properties): own code on top of WinForms, written from the
-' calls in src/frmMain*.vb; only the members the program uses. Each editor is a control around one WinForms editor and
-' keeps its value in EditValue; the typed properties (Text, DateTime, Time, Checked, SelectedIndex) read and write it.
+' Stand-in for the DevExpress WinForms editors (XtraEditors and their Properties): own code on top of WinForms, written
+' from the calls in src/frmMain*.vb; only the members the program uses. Each editor wraps one WinForms editor and keeps
+' its value in EditValue, which the typed properties (Text, DateTime, Time, Checked, SelectedIndex) read and write.
+' Properties take effect at EndInit (the designer's Begin/EndInit pair), ReadOnly also at once.
 
 Namespace DevExpress.XtraEditors.Controls
 
@@ -14,7 +14,7 @@ Namespace DevExpress.XtraEditors.Controls
         DisableTextEditor
     End Enum
 
-    ''' <summary>A button of an editor (Combo: the drop-down button, which the wrapped WinForms editors bring along).</summary>
+    ''' <summary>A button of an editor (Combo: the drop-down button the wrapped WinForms editors have anyway).</summary>
     Public Class EditorButton
         Friend ReadOnly Art As ButtonPredefines
 
@@ -27,15 +27,10 @@ End Namespace
 
 Namespace DevExpress.XtraEditors.Repository
 
-    ''' <summary>Settings of an editor (its Properties); each change reaches the editor at once, or at EndInit.</summary>
     Public Class RepositoryItem
         Implements ISupportInitialize
-        Private _nurLesen As Boolean, _init As Integer
+        Private _nurLesen As Boolean
         Friend Geändert As Action
-
-        Public Sub New()
-            Appearance.Geändert = AddressOf Melden
-        End Sub
 
         Public ReadOnly Property Appearance As New Utils.AppearanceObject()
 
@@ -45,56 +40,27 @@ Namespace DevExpress.XtraEditors.Repository
             End Get
             Set(value As Boolean)
                 _nurLesen = value
-                Melden()
+                Geändert?.Invoke()
             End Set
         End Property
 
-        Protected Sub Melden()
-            If _init = 0 AndAlso Geändert IsNot Nothing Then Geändert()
-        End Sub
-
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
-            _init += 1
         End Sub
 
         Public Sub EndInit() Implements ISupportInitialize.EndInit
-            _init = Math.Max(0, _init - 1)
-            Melden()
+            Geändert?.Invoke()
         End Sub
     End Class
 
     Public Class RepositoryItemTextEdit
         Inherits RepositoryItem
-        Private _länge As Integer
-
-        ''' <summary>Most characters the user may type; 0 = no limit.</summary>
         Public Property MaxLength As Integer
-            Get
-                Return _länge
-            End Get
-            Set(value As Integer)
-                _länge = value
-                Melden()
-            End Set
-        End Property
     End Class
 
     Public Class RepositoryItemButtonEdit
         Inherits RepositoryItemTextEdit
-        Private _stil As Controls.TextEditStyles
-
         Public ReadOnly Property Buttons As New Utils.Sammlung(Of Controls.EditorButton)
-
-        ''' <summary>DisableTextEditor: the value can only be picked, not typed.</summary>
         Public Property TextEditStyle As Controls.TextEditStyles
-            Get
-                Return _stil
-            End Get
-            Set(value As Controls.TextEditStyles)
-                _stil = value
-                Melden()
-            End Set
-        End Property
     End Class
 
     Public Class RepositoryItemComboBox
@@ -108,23 +74,12 @@ Namespace DevExpress.XtraEditors.Repository
 
     Public Class RepositoryItemDateEdit
         Inherits RepositoryItemButtonEdit
-        ''' <summary>Settings of the time part of the drop-down calendar.</summary>
         Public ReadOnly Property CalendarTimeProperties As New RepositoryItemTimeEdit()
     End Class
 
     Public Class RepositoryItemCheckEdit
         Inherits RepositoryItem
-        Private _caption As String = ""
-
-        Public Property Caption As String
-            Get
-                Return _caption
-            End Get
-            Set(value As String)
-                _caption = value
-                Melden()
-            End Set
-        End Property
+        Public Property Caption As String = ""
     End Class
 
 End Namespace
@@ -144,33 +99,25 @@ Namespace DevExpress.XtraEditors
     ''' <summary>Base of the editors: a control around one WinForms editor (Editor) that holds the value (EditValue).</summary>
     Public MustInherit Class BaseEdit
         Inherits Control
-        Private _wert As Object
-        Private _schiebt As Boolean
-        Private ReadOnly _eigenschaften As Repository.RepositoryItem
+        Private _wert As Object, _schiebt As Boolean
         Friend ReadOnly Editor As Control
 
         Public Event EditValueChanged As EventHandler
 
         Protected Sub New(editor As Control, eigenschaften As Repository.RepositoryItem)
             Me.Editor = editor
-            _eigenschaften = eigenschaften
+            Properties = eigenschaften
             eigenschaften.Geändert = AddressOf Anwenden
+            SetStyle(ControlStyles.Selectable, False)
             editor.Dock = DockStyle.Fill
             Controls.Add(editor)
             AddHandler editor.TextChanged, Sub(s, e) OnTextChanged(e)
             AddHandler editor.KeyDown, Sub(s, e) OnKeyDown(e)
-            AddHandler editor.KeyUp, Sub(s, e) OnKeyUp(e)
-            AddHandler editor.KeyPress, Sub(s, e) OnKeyPress(e)
             Size = New Size(100, 20)
         End Sub
 
         Public ReadOnly Property Properties As Repository.RepositoryItem
-            Get
-                Return _eigenschaften
-            End Get
-        End Property
 
-        ''' <summary>The layout control whose style the editor follows (kept for the designer).</summary>
         Public Property StyleController As Object
 
         Public Property EditValue As Object
@@ -191,7 +138,6 @@ Namespace DevExpress.XtraEditors
             End Set
         End Property
 
-        ''' <summary>The text shown; setting it sets EditValue.</summary>
         Public Overrides Property Text As String
             Get
                 Return If(Editor Is Nothing, MyBase.Text, Editor.Text)
@@ -201,12 +147,10 @@ Namespace DevExpress.XtraEditors
             End Set
         End Property
 
-        ''' <summary>Brings a value into the editor's form (DBNull counts as empty).</summary>
         Protected Overridable Function Normalisieren(wert As Object) As Object
             Return If(TypeOf wert Is DBNull, Nothing, wert)
         End Function
 
-        ''' <summary>Shows EditValue in the editor.</summary>
         Protected MustOverride Sub Anzeigen()
 
         ''' <summary>Takes a value the user entered in the editor.</summary>
@@ -222,10 +166,8 @@ Namespace DevExpress.XtraEditors
             RaiseEvent EditValueChanged(Me, e)
         End Sub
 
-        ''' <summary>Applies Properties to the editor.</summary>
         Friend Overridable Sub Anwenden()
-            Dim farbe = _eigenschaften.Appearance.Hintergrund
-            If Not farbe.IsEmpty Then Editor.BackColor = farbe
+            If Properties.Appearance.Options.UseBackColor Then Editor.BackColor = Properties.Appearance.BackColor
         End Sub
 
         Protected Overrides Sub OnGotFocus(e As EventArgs)
@@ -239,7 +181,6 @@ Namespace DevExpress.XtraEditors
 
         Public Sub New()
             Me.New(New TextBox(), New Repository.RepositoryItemTextEdit())
-            Anwenden()
         End Sub
 
         Protected Sub New(editor As Control, eigenschaften As Repository.RepositoryItemTextEdit)
@@ -274,7 +215,6 @@ Namespace DevExpress.XtraEditors
 
         Public Sub New()
             MyBase.New(New TextBox With {.Multiline = True, .ScrollBars = ScrollBars.Vertical, .AcceptsReturn = True}, New Repository.RepositoryItemTextEdit())
-            Anwenden()
         End Sub
     End Class
 
@@ -292,7 +232,6 @@ Namespace DevExpress.XtraEditors
             AddHandler Box.TextChanged, Sub()
                                             If Not _baut AndAlso Box.SelectedIndex < 0 Then Übernehmen(If(Box.Text = "", Nothing, Box.Text))
                                         End Sub
-            Anwenden()
         End Sub
 
         Private ReadOnly Property Box As ComboBox
@@ -318,7 +257,7 @@ Namespace DevExpress.XtraEditors
 
         Public Property SelectedItem As Object
             Get
-                Return If(Box.SelectedIndex >= 0, Properties.Items(Box.SelectedIndex), Nothing)
+                Return Box.SelectedItem
             End Get
             Set(value As Object)
                 EditValue = value
@@ -337,14 +276,13 @@ Namespace DevExpress.XtraEditors
             RaiseEvent SelectedIndexChanged(Me, e)
         End Sub
 
-        ''' <summary>Fills the list anew from Properties.Items and shows EditValue again.</summary>
         Private Sub ListeNeu()
             _baut = True
             Try
+                Dim stil = If(Properties.TextEditStyle = Global.DevExpress.XtraEditors.Controls.TextEditStyles.DisableTextEditor, ComboBoxStyle.DropDownList, ComboBoxStyle.DropDown)
+                If Box.DropDownStyle <> stil Then Box.DropDownStyle = stil
                 Box.Items.Clear()
-                For Each x In Properties.Items
-                    Box.Items.Add(If(x, ""))
-                Next
+                Box.Items.AddRange(Properties.Items.Select(Function(x) If(x, "")).ToArray())
                 Anzeigen()
             Finally
                 _baut = False
@@ -353,13 +291,7 @@ Namespace DevExpress.XtraEditors
 
         Friend Overrides Sub Anwenden()
             MyBase.Anwenden()
-            Dim stil = If(Properties.TextEditStyle = Global.DevExpress.XtraEditors.Controls.TextEditStyles.DisableTextEditor, ComboBoxStyle.DropDownList, ComboBoxStyle.DropDown)
-            If Box.DropDownStyle <> stil Then
-                _baut = True
-                Box.DropDownStyle = stil
-                Anzeigen()
-                _baut = False
-            End If
+            If Box IsNot Nothing Then ListeNeu()
         End Sub
     End Class
 
@@ -369,8 +301,7 @@ Namespace DevExpress.XtraEditors
         Private ReadOnly _format As String
         Private _leer As Boolean, _zeigt As Boolean
 
-        ''' <summary>The user entered a date (Nothing: emptied the field).</summary>
-        Friend Event Gewählt As Action(Of Object)
+        Friend Event Gewählt As Action(Of Object) ' the user entered a date (Nothing: emptied the field)
 
         Friend Sub New(format As String, nurZeit As Boolean)
             Me.Format = DateTimePickerFormat.Custom
@@ -379,21 +310,17 @@ Namespace DevExpress.XtraEditors
             ShowUpDown = nurZeit
         End Sub
 
-        ''' <summary>Shows a value, or nothing for Nothing or a date the picker cannot show.</summary>
         Friend Sub Zeigen(wert As Object)
             _zeigt = True
-            Try
-                _leer = wert Is Nothing OrElse CDate(wert) < MinDate OrElse CDate(wert) > MaxDate
-                CustomFormat = If(_leer, " ", _format)
-                Value = If(_leer, Date.Today, CDate(wert))
-            Finally
-                _zeigt = False
-            End Try
+            _leer = wert Is Nothing OrElse CDate(wert) < MinDate OrElse CDate(wert) > MaxDate
+            CustomFormat = If(_leer, " ", _format)
+            Value = If(_leer, Date.Today, CDate(wert))
+            _zeigt = False
         End Sub
 
         Public Overrides Property Text As String
             Get
-                Return If(_leer, "", MyBase.Text)
+                Return If(_leer, "", Value.ToString(_format))
             End Get
             Set(value As String)
                 MyBase.Text = value
@@ -421,7 +348,6 @@ Namespace DevExpress.XtraEditors
             If e.KeyCode = Keys.Delete OrElse e.KeyCode = Keys.Back Then Melden(Nothing)
         End Sub
 
-        ''' <summary>Nothing for empty values, else the value as Date.</summary>
         Friend Shared Function AlsDatum(wert As Object) As Object
             If wert Is Nothing OrElse TypeOf wert Is DBNull OrElse (TypeOf wert Is String AndAlso CStr(wert).Trim() = "") Then Return Nothing
             Return Convert.ToDateTime(wert)
@@ -436,7 +362,6 @@ Namespace DevExpress.XtraEditors
             MyBase.New(New DatumsFeld(Globalization.CultureInfo.CurrentCulture.DateTimeFormat.ShortDatePattern, False), New Repository.RepositoryItemDateEdit())
             AddHandler DirectCast(Editor, DatumsFeld).Gewählt, AddressOf Übernehmen
             Anzeigen()
-            Anwenden()
         End Sub
 
         Public Shadows ReadOnly Property Properties As Repository.RepositoryItemDateEdit
@@ -445,7 +370,6 @@ Namespace DevExpress.XtraEditors
             End Get
         End Property
 
-        ''' <summary>The date, or Date.MinValue when empty.</summary>
         Public Property DateTime As Date
             Get
                 Return If(EditValue Is Nothing, Date.MinValue, CDate(EditValue))
@@ -470,12 +394,8 @@ Namespace DevExpress.XtraEditors
 
         Public Sub New()
             MyBase.New(New DatumsFeld("HH:mm", True), New Repository.RepositoryItemTimeEdit())
-            AddHandler DirectCast(Editor, DatumsFeld).Gewählt, Sub(w)
-                                                                  Dim tag = If(EditValue Is Nothing, Date.Today, CDate(EditValue).Date)
-                                                                  Übernehmen(If(w Is Nothing, Nothing, tag + CDate(w).TimeOfDay))
-                                                              End Sub
+            AddHandler DirectCast(Editor, DatumsFeld).Gewählt, Sub(w) Übernehmen(If(w Is Nothing, Nothing, CObj(If(EditValue Is Nothing, Date.Today, CDate(EditValue).Date) + CDate(w).TimeOfDay)))
             Anzeigen()
-            Anwenden()
         End Sub
 
         Public Shadows ReadOnly Property Properties As Repository.RepositoryItemTimeEdit
@@ -484,7 +404,6 @@ Namespace DevExpress.XtraEditors
             End Get
         End Property
 
-        ''' <summary>The value; Date.MinValue when empty.</summary>
         Public Property Time As Date
             Get
                 Return If(EditValue Is Nothing, Date.MinValue, CDate(EditValue))
@@ -499,7 +418,7 @@ Namespace DevExpress.XtraEditors
         End Function
 
         Protected Overrides Sub Anzeigen()
-            DirectCast(Editor, DatumsFeld).Zeigen(If(EditValue Is Nothing, Nothing, Date.Today + CDate(EditValue).TimeOfDay))
+            DirectCast(Editor, DatumsFeld).Zeigen(If(EditValue Is Nothing, Nothing, CObj(Date.Today + CDate(EditValue).TimeOfDay)))
         End Sub
     End Class
 
@@ -514,7 +433,6 @@ Namespace DevExpress.XtraEditors
             AddHandler Box.CheckedChanged, Sub() Übernehmen(Box.Checked)
             Size = New Size(75, 19)
             EditValue = False
-            Anwenden()
         End Sub
 
         Private ReadOnly Property Box As CheckBox
@@ -538,15 +456,6 @@ Namespace DevExpress.XtraEditors
             End Set
         End Property
 
-        Public Overrides Property Text As String
-            Get
-                Return If(Editor Is Nothing, "", Properties.Caption)
-            End Get
-            Set(value As String)
-                If Editor IsNot Nothing Then Properties.Caption = value
-            End Set
-        End Property
-
         Protected Overrides Function Normalisieren(wert As Object) As Object
             Return Convert.ToBoolean(If(MyBase.Normalisieren(wert), False))
         End Function
@@ -567,10 +476,8 @@ Namespace DevExpress.XtraEditors
         End Sub
     End Class
 
-    ''' <summary>An entry of a CheckedListBoxControl: a value shown by its description, with a check state.</summary>
     Public Class CheckedListBoxItem
-        Friend Liste As CheckedListBoxControl
-        Friend Zustand As CheckState
+        Friend Liste As CheckedListBoxControl, Zustand As CheckState
 
         Public Sub New(value As Object, description As String)
             Me.Value = value
@@ -586,7 +493,7 @@ Namespace DevExpress.XtraEditors
             End Get
             Set(value As CheckState)
                 Zustand = value
-                If Liste IsNot Nothing Then Liste.ZustandZeigen(Me)
+                Liste?.ZustandZeigen(Me)
             End Set
         End Property
 
@@ -604,7 +511,6 @@ Namespace DevExpress.XtraEditors
         End Function
     End Class
 
-    ''' <summary>List of entries with check boxes (a WinForms CheckedListBox; a click checks).</summary>
     Public Class CheckedListBoxControl
         Inherits Control
         Implements ISupportInitialize
@@ -612,10 +518,10 @@ Namespace DevExpress.XtraEditors
         Private _baut As Boolean
 
         Public Sub New()
+            SetStyle(ControlStyles.Selectable, False)
             Controls.Add(_liste)
             Items.Aufgenommen = Sub(i) i.Liste = Me
             Items.Geändert = AddressOf ListeNeu
-            Appearance.Geändert = Sub() If Appearance.Options.UseBackColor Then _liste.BackColor = Appearance.BackColor
             AddHandler _liste.ItemCheck, Sub(s, e)
                                              If Not _baut Then DirectCast(_liste.Items(e.Index), CheckedListBoxItem).Zustand = e.NewValue
                                          End Sub
@@ -625,7 +531,6 @@ Namespace DevExpress.XtraEditors
         Public ReadOnly Property Appearance As New Utils.AppearanceObject()
         Public Property StyleController As Object
 
-        ''' <summary>The checked entries.</summary>
         Public ReadOnly Property CheckedItems As List(Of CheckedListBoxItem)
             Get
                 Return Items.Where(Function(i) i.CheckState = CheckState.Checked).ToList()
@@ -665,6 +570,7 @@ Namespace DevExpress.XtraEditors
 
         Public Sub EndInit() Implements ISupportInitialize.EndInit
             _liste.EndUpdate()
+            If Appearance.Options.UseBackColor Then _liste.BackColor = Appearance.BackColor
         End Sub
     End Class
 
@@ -678,7 +584,6 @@ Namespace DevExpress.XtraEditors
         Public Property StyleController As Object
     End Class
 
-    ''' <summary>Button with an optional image (ImageOptions).</summary>
     Public Class SimpleButton
         Inherits Button
 
@@ -695,36 +600,27 @@ Namespace DevExpress.XtraEditors
         End Sub
     End Class
 
+    ''' <summary>The button's image: left of the text, or above it with ImageToTextAlignment TopCenter.</summary>
     Public Class SimpleButtonImageOptions
         Private ReadOnly _knopf As SimpleButton
-        Private _bild As Image, _ort As ImageLocation, _ausrichtung As ImageAlignToText
+        Private _ausrichtung As ImageAlignToText
 
         Friend Sub New(knopf As SimpleButton)
             _knopf = knopf
         End Sub
 
+        Public Property Location As ImageLocation
+
         Public Property Image As Image
             Get
-                Return _bild
+                Return _knopf.Image
             End Get
             Set(value As Image)
-                _bild = value
+                _knopf.Image = value
                 Anwenden()
             End Set
         End Property
 
-        ''' <summary>Where the image sits when ImageToTextAlignment is None.</summary>
-        Public Property Location As ImageLocation
-            Get
-                Return _ort
-            End Get
-            Set(value As ImageLocation)
-                _ort = value
-                Anwenden()
-            End Set
-        End Property
-
-        ''' <summary>TopCenter: the image above the text.</summary>
         Public Property ImageToTextAlignment As ImageAlignToText
             Get
                 Return _ausrichtung
@@ -736,14 +632,9 @@ Namespace DevExpress.XtraEditors
         End Property
 
         Private Sub Anwenden()
-            _knopf.Image = _bild
-            If _ausrichtung = ImageAlignToText.TopCenter Then
-                _knopf.TextImageRelation = TextImageRelation.ImageAboveText
-                _knopf.ImageAlign = ContentAlignment.MiddleCenter
-            Else
-                _knopf.TextImageRelation = TextImageRelation.ImageBeforeText
-                _knopf.ImageAlign = ContentAlignment.MiddleLeft
-            End If
+            Dim oben = _ausrichtung = ImageAlignToText.TopCenter
+            _knopf.TextImageRelation = If(_knopf.Image Is Nothing, TextImageRelation.Overlay, If(oben, TextImageRelation.ImageAboveText, TextImageRelation.ImageBeforeText))
+            _knopf.ImageAlign = If(oben, ContentAlignment.MiddleCenter, ContentAlignment.MiddleLeft)
         End Sub
     End Class
 

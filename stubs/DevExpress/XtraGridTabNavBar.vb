@@ -14,15 +14,15 @@ Namespace DevExpress.XtraGrid
             .SelectionMode = DataGridViewSelectionMode.FullRowSelect, .MultiSelect = False, .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill}
 
         Public Sub New()
+            SetStyle(ControlStyles.Selectable, False)
             Controls.Add(Tabelle)
             AddHandler Tabelle.CellClick, Sub(s, e)
-                                              If e.RowIndex >= 0 AndAlso TypeOf _ansicht Is Views.Grid.GridView Then DirectCast(_ansicht, Views.Grid.GridView).Geklickt(e.RowIndex)
+                                              If e.RowIndex >= 0 Then TryCast(_ansicht, Views.Grid.GridView)?.Geklickt(e.RowIndex)
                                           End Sub
         End Sub
 
         Public ReadOnly Property ViewCollection As New Utils.Sammlung(Of Views.Base.BaseView)
 
-        ''' <summary>The view whose options and events apply to the grid.</summary>
         Public Property MainView As Views.Base.BaseView
             Get
                 Return _ansicht
@@ -30,7 +30,7 @@ Namespace DevExpress.XtraGrid
             Set(value As Views.Base.BaseView)
                 _ansicht = value
                 If value IsNot Nothing AndAlso value.GridControl IsNot Me Then value.GridControl = Me
-                Anwenden()
+                EndInit()
             End Set
         End Property
 
@@ -41,26 +41,21 @@ Namespace DevExpress.XtraGrid
             Set(value As Object)
                 _quelle = value
                 Tabelle.DataSource = value
-                Anwenden()
+                EndInit()
             End Set
         End Property
 
-        ''' <summary>The rows in the order shown (a sort by column header sorts this view).</summary>
+        ''' <summary>The rows in the order shown (a click on a column header sorts this view).</summary>
         Friend Function Zeilen() As DataView
-            If TypeOf _quelle Is DataTable Then Return DirectCast(_quelle, DataTable).DefaultView
-            Return TryCast(_quelle, DataView)
+            Return If(TryCast(_quelle, DataView), TryCast(_quelle, DataTable)?.DefaultView)
         End Function
-
-        Friend Sub Anwenden()
-            Dim v = TryCast(_ansicht, Views.Grid.GridView)
-            If v IsNot Nothing Then Tabelle.ReadOnly = v.OptionsBehavior.ReadOnly OrElse Not v.OptionsBehavior.Editable
-        End Sub
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub
 
         Public Sub EndInit() Implements ISupportInitialize.EndInit
-            Anwenden()
+            Dim v = TryCast(_ansicht, Views.Grid.GridView)
+            If v IsNot Nothing Then Tabelle.ReadOnly = v.OptionsBehavior.ReadOnly OrElse Not v.OptionsBehavior.Editable
         End Sub
     End Class
 
@@ -88,7 +83,7 @@ Namespace DevExpress.XtraGrid.Views.Base
         End Sub
 
         Public Sub EndInit() Implements ISupportInitialize.EndInit
-            _grid?.Anwenden()
+            _grid?.EndInit()
         End Sub
     End Class
 
@@ -112,28 +107,8 @@ Namespace DevExpress.XtraGrid.Views.Grid
     End Class
 
     Public Class GridOptionsBehavior
-        Private _editierbar As Boolean = True, _nurLesen As Boolean
-        Friend Geändert As Action
-
-        Public Property Editable As Boolean
-            Get
-                Return _editierbar
-            End Get
-            Set(value As Boolean)
-                _editierbar = value
-                Geändert?.Invoke()
-            End Set
-        End Property
-
+        Public Property Editable As Boolean = True
         Public Property [ReadOnly] As Boolean
-            Get
-                Return _nurLesen
-            End Get
-            Set(value As Boolean)
-                _nurLesen = value
-                Geändert?.Invoke()
-            End Set
-        End Property
     End Class
 
     ''' <summary>Table view of a GridControl; a row handle is the index of a row as shown.</summary>
@@ -142,36 +117,29 @@ Namespace DevExpress.XtraGrid.Views.Grid
 
         Public Event RowClick(sender As Object, e As RowClickEventArgs)
 
-        Public Sub New()
-            OptionsBehavior.Geändert = Sub() GridControl?.Anwenden()
-        End Sub
-
         Public ReadOnly Property OptionsView As New GridOptionsView()
         Public ReadOnly Property OptionsBehavior As New GridOptionsBehavior()
 
         Public ReadOnly Property RowCount As Integer
             Get
-                Dim z = GridControl?.Zeilen()
-                Return If(z Is Nothing, 0, z.Count)
+                Return If(GridControl?.Zeilen()?.Count, 0)
             End Get
         End Property
 
         Public Function GetDataRow(rowHandle As Integer) As DataRow
             Dim z = GridControl?.Zeilen()
-            If z Is Nothing OrElse rowHandle < 0 OrElse rowHandle >= z.Count Then Return Nothing
-            Return z(rowHandle).Row
+            Return If(z Is Nothing OrElse rowHandle < 0 OrElse rowHandle >= z.Count, Nothing, z(rowHandle).Row)
         End Function
 
         ''' <summary>The row with the focus; Integer.MinValue when there is none.</summary>
         Public Property FocusedRowHandle As Integer
             Get
-                Dim zelle = GridControl?.Tabelle.CurrentCell
-                Return If(zelle Is Nothing, Integer.MinValue, zelle.RowIndex)
+                Return If(GridControl?.Tabelle.CurrentCell?.RowIndex, Integer.MinValue)
             End Get
             Set(value As Integer)
                 Dim t = GridControl?.Tabelle
                 If t Is Nothing OrElse value < 0 OrElse value >= t.Rows.Count Then Return
-                Dim spalte = t.Columns.GetFirstColumn(DataGridViewElementStates.Visible)
+                Dim spalte = t.Columns.Cast(Of DataGridViewColumn)().FirstOrDefault(Function(c) c.Visible)
                 If spalte IsNot Nothing Then t.CurrentCell = t.Rows(value).Cells(spalte.Index)
             End Set
         End Property
@@ -194,14 +162,14 @@ Namespace DevExpress.XtraTab
         Implements ISupportInitialize
         Private _wunsch As XtraTabPage
 
-        ''' <summary>The page shown; a page set before it is added is selected once it is there (at EndInit).</summary>
+        ''' <summary>The page shown; one set before it is added is selected at EndInit.</summary>
         Public Property SelectedTabPage As XtraTabPage
             Get
                 Return TryCast(SelectedTab, XtraTabPage)
             End Get
             Set(value As XtraTabPage)
                 _wunsch = value
-                If value IsNot Nothing AndAlso TabPages.Contains(value) Then SelectedTab = value
+                EndInit()
             End Set
         End Property
 
@@ -241,7 +209,6 @@ Namespace DevExpress.XtraNavBar
         Public Property Tag As Object
     End Class
 
-    ''' <summary>An item shown in a group.</summary>
     Public Class NavBarItemLink
         Friend ReadOnly Gruppe As NavBarGroup
 
@@ -275,36 +242,17 @@ Namespace DevExpress.XtraNavBar
     End Class
 
     Public Class NavBarGroup
-        Private _caption As String, _offen As Boolean, _gewählt As NavBarItemLink
+        Private _gewählt As NavBarItemLink
         Friend Nav As NavBarControl
 
         Public Sub New(caption As String)
-            _caption = caption
-            ItemLinks = New NavBarItemLinkCollection(Me) With {.Geändert = AddressOf Melden}
+            Me.Caption = caption
+            ItemLinks = New NavBarItemLinkCollection(Me) With {.Geändert = Sub() Nav?.Neu()}
         End Sub
 
         Public ReadOnly Property ItemLinks As NavBarItemLinkCollection
-
         Public Property Caption As String
-            Get
-                Return _caption
-            End Get
-            Set(value As String)
-                _caption = value
-                Melden()
-            End Set
-        End Property
-
-        ''' <summary>Whether the group's links are shown under its caption.</summary>
         Public Property Expanded As Boolean
-            Get
-                Return _offen
-            End Get
-            Set(value As Boolean)
-                _offen = value
-                Melden()
-            End Set
-        End Property
 
         Public Property SelectedLink As NavBarItemLink
             Get
@@ -312,14 +260,10 @@ Namespace DevExpress.XtraNavBar
             End Get
             Set(value As NavBarItemLink)
                 _gewählt = value
-                If value IsNot Nothing AndAlso Nav IsNot Nothing Then Nav.Gewählt(Me)
-                Melden()
+                If value IsNot Nothing Then Nav?.Gewählt(Me)
+                Nav?.Invalidate()
             End Set
         End Property
-
-        Private Sub Melden()
-            Nav?.Neu()
-        End Sub
     End Class
 
     Public Class NavBarGroupCollection
@@ -341,12 +285,12 @@ Namespace DevExpress.XtraNavBar
     End Class
 
     Public Class NavBarAppearances
-        ''' <summary>Look of the selected link.</summary>
+        ''' <summary>Back colour of the selected link.</summary>
         Public ReadOnly Property ItemActive As New Utils.AppearanceObject()
     End Class
 
     Public Class OptionsNavPane
-        ''' <summary>Kept for the designer: width of the bar in navigation-pane style, which this bar does not use.</summary>
+        ''' <summary>Kept for the designer: this bar has no navigation-pane style.</summary>
         Public Property ExpandedWidth As Integer
     End Class
 
@@ -365,7 +309,6 @@ Namespace DevExpress.XtraNavBar
     Public Class NavBarControl
         Inherits ScrollableControl
         Implements ISupportInitialize
-        Private Const Kopfhöhe = 24, Zeilenhöhe = 22
         Private _aktiv As NavBarGroup
         Private ReadOnly _flächen As New List(Of (Bereich As Rectangle, Ziel As Object))
 
@@ -377,7 +320,6 @@ Namespace DevExpress.XtraNavBar
             Groups.Aufgenommen = Sub(g) g.Nav = Me
             Groups.Geändert = AddressOf Neu
             Items.Geändert = AddressOf ItemsGeändert
-            Appearance.ItemActive.Geändert = AddressOf Invalidate
         End Sub
 
         Public ReadOnly Property Groups As New NavBarGroupCollection()
@@ -396,34 +338,32 @@ Namespace DevExpress.XtraNavBar
             End Set
         End Property
 
-        ''' <summary>A link of the group was selected: with OneInControl the other groups lose theirs.</summary>
+        ''' <summary>With OneInControl the other groups lose their selected link.</summary>
         Friend Sub Gewählt(gruppe As NavBarGroup)
             If LinkSelectionMode <> LinkSelectionModeType.OneInControl Then Return
-            For Each g In Groups
-                If g IsNot gruppe AndAlso g.SelectedLink IsNot Nothing Then g.SelectedLink = Nothing
+            For Each g In Groups.Where(Function(x) x IsNot gruppe AndAlso x.SelectedLink IsNot Nothing)
+                g.SelectedLink = Nothing
             Next
         End Sub
 
-        ''' <summary>Links whose item was taken out of Items go too.</summary>
+        ''' <summary>Links whose item left Items go too.</summary>
         Private Sub ItemsGeändert()
             For Each g In Groups
-                For i = g.ItemLinks.Count - 1 To 0 Step -1
-                    If Not Items.Contains(g.ItemLinks(i).Item) Then g.ItemLinks.RemoveAt(i)
+                For Each l In g.ItemLinks.Where(Function(x) Not Items.Contains(x.Item)).ToList()
+                    g.ItemLinks.Remove(l)
                 Next
             Next
         End Sub
 
-        ''' <summary>Lays out captions and links anew.</summary>
         Friend Sub Neu()
             _flächen.Clear()
-            Dim y = 0, breite = ClientSize.Width
+            Dim y = 0
             For Each g In Groups
-                _flächen.Add((New Rectangle(0, y, breite, Kopfhöhe), g))
-                y += Kopfhöhe
-                If Not g.Expanded Then Continue For
-                For Each l In g.ItemLinks
-                    _flächen.Add((New Rectangle(0, y, breite, Zeilenhöhe), l))
-                    y += Zeilenhöhe
+                _flächen.Add((New Rectangle(0, y, ClientSize.Width, 24), g))
+                y += 24
+                For Each l In If(g.Expanded, g.ItemLinks, Enumerable.Empty(Of NavBarItemLink)())
+                    _flächen.Add((New Rectangle(0, y, ClientSize.Width, 22), l))
+                    y += 22
                 Next
             Next
             AutoScrollMinSize = New Size(0, y)
@@ -437,51 +377,37 @@ Namespace DevExpress.XtraNavBar
 
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
             MyBase.OnPaint(e)
-            Dim g = e.Graphics
-            g.TranslateTransform(AutoScrollPosition.X, AutoScrollPosition.Y)
-            Dim aktivFarbe = Appearance.ItemActive.Hintergrund
-            If aktivFarbe.IsEmpty Then aktivFarbe = SystemColors.Highlight
+            e.Graphics.TranslateTransform(AutoScrollPosition.X, AutoScrollPosition.Y)
+            Dim aktiv = Appearance.ItemActive.Hintergrund
+            If aktiv.IsEmpty Then aktiv = SystemColors.Highlight
             Using fett As New Font(Font, FontStyle.Bold)
                 For Each f In _flächen
-                    Dim r = f.Bereich
-                    If TypeOf f.Ziel Is NavBarGroup Then
-                        Dim gruppe = DirectCast(f.Ziel, NavBarGroup)
-                        Using p As New SolidBrush(Utils.Mischen(BackColor, ForeColor, If(gruppe Is ActiveGroup, 0.16, 0.08)))
-                            g.FillRectangle(p, r)
-                        End Using
-                        TextRenderer.DrawText(g, If(gruppe.Expanded, "▾ ", "▸ ") & gruppe.Caption, fett, New Rectangle(r.X + 6, r.Y, r.Width - 12, r.Height), ForeColor,
-                                              TextFormatFlags.VerticalCenter Or TextFormatFlags.EndEllipsis Or TextFormatFlags.SingleLine Or TextFormatFlags.NoPrefix)
-                    Else
-                        Dim link = DirectCast(f.Ziel, NavBarItemLink), gewählt = link.Gruppe.SelectedLink Is link
-                        If gewählt Then
-                            Using p As New SolidBrush(aktivFarbe)
-                                g.FillRectangle(p, r)
-                            End Using
-                        End If
-                        TextRenderer.DrawText(g, link.Caption, Font, New Rectangle(r.X + 22, r.Y, r.Width - 28, r.Height), If(gewählt, Utils.Kontrast(aktivFarbe), ForeColor),
-                                              TextFormatFlags.VerticalCenter Or TextFormatFlags.EndEllipsis Or TextFormatFlags.SingleLine Or TextFormatFlags.NoPrefix)
-                    End If
+                    Dim gruppe = TryCast(f.Ziel, NavBarGroup), link = TryCast(f.Ziel, NavBarItemLink)
+                    Dim hg = If(gruppe IsNot Nothing, Utils.Mischen(BackColor, ForeColor, If(gruppe Is ActiveGroup, 0.16, 0.08)), If(link.Gruppe.SelectedLink Is link, aktiv, BackColor))
+                    Using p As New SolidBrush(hg)
+                        e.Graphics.FillRectangle(p, f.Bereich)
+                    End Using
+                    Dim r As New Rectangle(f.Bereich.X + If(gruppe Is Nothing, 22, 6), f.Bereich.Y, f.Bereich.Width - 28, f.Bereich.Height)
+                    TextRenderer.DrawText(e.Graphics, If(gruppe Is Nothing, link.Caption, If(gruppe.Expanded, "▾ ", "▸ ") & gruppe.Caption),
+                                          If(gruppe Is Nothing, Font, fett), r, If(hg = aktiv, Utils.Kontrast(aktiv), ForeColor), Utils.Einzeilig)
                 Next
             End Using
         End Sub
 
         Protected Overrides Sub OnMouseClick(e As MouseEventArgs)
             MyBase.OnMouseClick(e)
-            If e.Button <> MouseButtons.Left Then Return
             Dim p As New Point(e.X - AutoScrollPosition.X, e.Y - AutoScrollPosition.Y)
-            For Each f In _flächen
-                If Not f.Bereich.Contains(p) Then Continue For
-                If TypeOf f.Ziel Is NavBarGroup Then
-                    Dim gruppe = DirectCast(f.Ziel, NavBarGroup)
-                    ActiveGroup = gruppe
-                    gruppe.Expanded = Not gruppe.Expanded
-                Else
-                    Dim link = DirectCast(f.Ziel, NavBarItemLink)
-                    If LinkSelectionMode <> LinkSelectionModeType.None Then link.Gruppe.SelectedLink = link
-                    RaiseEvent LinkClicked(Me, New NavBarLinkEventArgs(link))
-                End If
-                Return
-            Next
+            Dim ziel = _flächen.FirstOrDefault(Function(f) f.Bereich.Contains(p)).Ziel
+            If e.Button <> MouseButtons.Left OrElse ziel Is Nothing Then Return
+            If TypeOf ziel Is NavBarGroup Then
+                ActiveGroup = DirectCast(ziel, NavBarGroup)
+                ActiveGroup.Expanded = Not ActiveGroup.Expanded
+                Neu()
+            Else
+                Dim link = DirectCast(ziel, NavBarItemLink)
+                If LinkSelectionMode <> LinkSelectionModeType.None Then link.Gruppe.SelectedLink = link
+                RaiseEvent LinkClicked(Me, New NavBarLinkEventArgs(link))
+            End If
         End Sub
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit

@@ -1,9 +1,9 @@
 ' Stand-in for the DevExpress layout control (XtraLayout): own code on top of WinForms, written from the calls in
-' src/frmMain*.vb; only the members the program uses. Every item has a Location and Size in design units relative to the
-' inside of the group it is in; the Root fills the control, and a group that is larger or smaller than designed scales
-' its items to fit. A LayoutControlItem puts its control into its bounds (2 px padding, after a label of TextSize.Width
-' when TextVisible); one-line editors and plain buttons keep their height. Splitters can be dragged, tabbed groups show
-' only the selected page, and the layout (Name, Location, Size, visibility, Text) is saved to and restored from XML.
+' src/frmMain*.vb; only the members the program uses. Item Location/Size are design units inside the item's group; the
+' Root fills the control and each group scales its items to its real size. An item's control sits in its bounds (2 px in,
+' right of the label: TextSize.Width scaled, or the group's longest label if wider); one-line editors and plain buttons
+' keep their height. Splitters drag, tabbed groups show the selected page, the layout round-trips through XML. Layout
+' happens at EndInit, on resize, restore, splitter drag and tab click.
 
 Namespace DevExpress.XtraLayout
 
@@ -18,73 +18,20 @@ Namespace DevExpress.XtraLayout
 
     Public MustInherit Class BaseLayoutItem
         Implements ISupportInitialize
-        Private _ort As Point, _größe As Size, _text As String, _textSichtbar As Boolean = True
-        Private _textGröße As Size, _sichtbarkeit As LayoutVisibility, _init As Integer
         Friend Parent As BaseLayoutItem
         Friend Besitzer As LayoutControl
-        ''' <summary>Where the item is now, in pixels of the layout control (empty while hidden).</summary>
-        Friend Bereich As Rectangle
-        ''' <summary>Pixels per design unit in the group the item is in.</summary>
-        Friend Maßstab As New SizeF(1, 1)
+        Friend Bereich As Rectangle ' now, in pixels of the layout control; empty while hidden
+        Friend Maßstab As New SizeF(1, 1) ' pixels per design unit in the item's group
 
         Public Property Name As String
         Public Property CustomizationFormText As String
         Public Property AllowHotTrack As Boolean
-
         Public Property Location As Point
-            Get
-                Return _ort
-            End Get
-            Set(value As Point)
-                Setzen(_ort, value)
-            End Set
-        End Property
-
         Public Property Size As Size
-            Get
-                Return _größe
-            End Get
-            Set(value As Size)
-                Setzen(_größe, value)
-            End Set
-        End Property
-
         Public Property Text As String
-            Get
-                Return _text
-            End Get
-            Set(value As String)
-                Setzen(_text, value)
-            End Set
-        End Property
-
-        Public Property TextVisible As Boolean
-            Get
-                Return _textSichtbar
-            End Get
-            Set(value As Boolean)
-                Setzen(_textSichtbar, value)
-            End Set
-        End Property
-
-        ''' <summary>Size of the label area; its width is the room the label takes left of the control.</summary>
+        Public Property TextVisible As Boolean = True
         Public Property TextSize As Size
-            Get
-                Return _textGröße
-            End Get
-            Set(value As Size)
-                Setzen(_textGröße, value)
-            End Set
-        End Property
-
         Public Property Visibility As LayoutVisibility
-            Get
-                Return _sichtbarkeit
-            End Get
-            Set(value As LayoutVisibility)
-                Setzen(_sichtbarkeit, value)
-            End Set
-        End Property
 
         Friend ReadOnly Property LayoutControl As LayoutControl
             Get
@@ -96,23 +43,11 @@ Namespace DevExpress.XtraLayout
             End Get
         End Property
 
-        Private Sub Setzen(Of T)(ByRef feld As T, wert As T)
-            feld = wert
-            Melden()
-        End Sub
-
-        ''' <summary>Lays the layout out anew after a change (not while initialising).</summary>
-        Protected Sub Melden()
-            If _init = 0 Then LayoutControl?.Neu()
-        End Sub
-
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
-            _init += 1
         End Sub
 
         Public Sub EndInit() Implements ISupportInitialize.EndInit
-            _init = Math.Max(0, _init - 1)
-            Melden()
+            LayoutControl?.Neu()
         End Sub
 
         Friend Overridable Function Kinder() As IEnumerable(Of BaseLayoutItem)
@@ -133,24 +68,23 @@ Namespace DevExpress.XtraLayout
         Friend Overridable Sub Zeichnen(g As Graphics, lc As LayoutControl)
         End Sub
 
-        ''' <summary>Moves and resizes in design units without laying out (for the splitter).</summary>
         Friend Sub Verschieben(dx As Integer, dy As Integer, dw As Integer, dh As Integer)
-            _ort.Offset(dx, dy)
-            _größe = New Size(_größe.Width + dw, _größe.Height + dh)
+            Location = New Point(Location.X + dx, Location.Y + dy)
+            Size = New Size(Size.Width + dw, Size.Height + dh)
         End Sub
 
         Friend Function AlsXml() As XElement
-            Dim e = <Item Name=<%= If(Name, "") %> X=<%= _ort.X %> Y=<%= _ort.Y %> Width=<%= _größe.Width %> Height=<%= _größe.Height %>
-                        Visible=<%= _sichtbarkeit = LayoutVisibility.Always %> Text=<%= If(_text, "") %>/>
+            Dim e = <Item Name=<%= If(Name, "") %> X=<%= Location.X %> Y=<%= Location.Y %> Width=<%= Size.Width %> Height=<%= Size.Height %>
+                        Visible=<%= Visibility = LayoutVisibility.Always %> Text=<%= If(Text, "") %>/>
             If TypeOf Me Is TabbedControlGroup Then e.@Tab = DirectCast(Me, TabbedControlGroup).SelectedTabPageIndex.ToString()
             Return e
         End Function
 
         Friend Sub Laden(e As XElement)
-            _ort = New Point(CInt(e.@X), CInt(e.@Y))
-            _größe = New Size(CInt(e.@Width), CInt(e.@Height))
-            _sichtbarkeit = If(CBool(e.@Visible), LayoutVisibility.Always, LayoutVisibility.Never)
-            _text = If(e.@Text = "" AndAlso _text Is Nothing, Nothing, e.@Text)
+            Location = New Point(CInt(e.@X), CInt(e.@Y))
+            Size = New Size(CInt(e.@Width), CInt(e.@Height))
+            Visibility = If(CBool(e.@Visible), LayoutVisibility.Always, LayoutVisibility.Never)
+            Text = If(e.@Text = "" AndAlso Text Is Nothing, Nothing, e.@Text)
             If e.@Tab IsNot Nothing AndAlso TypeOf Me Is TabbedControlGroup Then DirectCast(Me, TabbedControlGroup).SelectedTabPageIndex = CInt(e.@Tab)
         End Sub
 
@@ -170,55 +104,47 @@ Namespace DevExpress.XtraLayout
         End Sub
     End Class
 
-    ''' <summary>Holds one control and its label.</summary>
     Public Class LayoutControlItem
         Inherits BaseLayoutItem
-        Private _control As Control
+        Friend Gruppenbreite As Integer ' widest label of the group
 
         Public Property Control As Control
-            Get
-                Return _control
-            End Get
-            Set(value As Control)
-                _control = value
-                Melden()
-            End Set
-        End Property
 
-        Private Function Textbreite(lc As LayoutControl) As Integer
+        Friend Function Gemessen(lc As LayoutControl) As Integer
+            Return If(Not TextVisible OrElse String.IsNullOrEmpty(Text), 0, TextRenderer.MeasureText(Text, lc.Font).Width)
+        End Function
+
+        Private Function Textbreite() As Integer
             If Not TextVisible OrElse String.IsNullOrEmpty(Text) Then Return 0
-            Return If(TextSize.Width > 0, TextSize.Width, TextRenderer.MeasureText(Text, lc.Font).Width)
+            Return Math.Max(CInt(TextSize.Width * Maßstab.Width), Gruppenbreite)
         End Function
 
         Friend Overrides Sub Anordnen(r As Rectangle, lc As LayoutControl)
             MyBase.Anordnen(r, lc)
-            If _control Is Nothing Then Return
-            Dim links = Textbreite(lc)
+            If Control Is Nothing Then Return
+            Dim links = Textbreite()
             If links > 0 Then links += 3
             Dim z As New Rectangle(r.X + 2 + links, r.Y + 2, Math.Max(0, r.Width - 4 - links), Math.Max(0, r.Height - 4))
-            If _control.AutoSize Then
-                _control.Location = z.Location
+            If TypeOf Control Is Label AndAlso Control.AutoSize Then
+                Control.Location = z.Location
             Else
-                Dim fest = (TypeOf _control Is XtraEditors.BaseEdit AndAlso Not TypeOf _control Is XtraEditors.MemoEdit) OrElse
-                           (TypeOf _control Is XtraEditors.SimpleButton AndAlso DirectCast(_control, XtraEditors.SimpleButton).Image Is Nothing)
-                If fest Then z.Height = Math.Min(z.Height, _control.Height)
-                _control.Bounds = z
+                If (TypeOf Control Is XtraEditors.BaseEdit AndAlso Not TypeOf Control Is XtraEditors.MemoEdit) OrElse
+                   (TypeOf Control Is XtraEditors.SimpleButton AndAlso DirectCast(Control, XtraEditors.SimpleButton).Image Is Nothing) Then z.Height = Math.Min(z.Height, Control.Height)
+                Control.Bounds = z
             End If
-            If lc.Versteckt.Remove(_control) Then _control.Visible = True
+            If lc.Versteckt.Remove(Control) Then Control.Visible = True
         End Sub
 
         Friend Overrides Sub Verbergen(lc As LayoutControl)
             MyBase.Verbergen(lc)
-            If _control IsNot Nothing AndAlso lc.Versteckt.Add(_control) Then _control.Visible = False
+            If Control IsNot Nothing AndAlso lc.Versteckt.Add(Control) Then Control.Visible = False
         End Sub
 
-        ''' <summary>Draws the label left of the control, centred on the control's first line.</summary>
         Friend Overrides Sub Zeichnen(g As Graphics, lc As LayoutControl)
-            Dim breite = Textbreite(lc)
-            If breite = 0 OrElse _control Is Nothing Then Return
-            Dim r As New Rectangle(Bereich.X + 2, _control.Top, breite, Math.Min(_control.Height, 22))
-            TextRenderer.DrawText(g, Text, lc.Font, r, If(_control.Enabled, lc.ForeColor, SystemColors.GrayText),
-                                  TextFormatFlags.VerticalCenter Or TextFormatFlags.EndEllipsis Or TextFormatFlags.SingleLine Or TextFormatFlags.NoPrefix)
+            Dim breite = Textbreite()
+            If breite = 0 OrElse Control Is Nothing Then Return
+            TextRenderer.DrawText(g, Text, lc.Font, New Rectangle(Bereich.X + 2, Control.Top, breite, Math.Min(Control.Height, 22)),
+                                  If(Control.Enabled, lc.ForeColor, SystemColors.GrayText), Utils.Einzeilig)
         End Sub
     End Class
 
@@ -256,21 +182,17 @@ Namespace DevExpress.XtraLayout
             Dim länge = Function(i As BaseLayoutItem) If(Senkrecht, i.Size.Width, i.Size.Height)
             If vor.Any(Function(i) länge(i) + d < 20) OrElse nach.Any(Function(i) länge(i) - d < 20) Then Return False
             Dim dx = If(Senkrecht, d, 0), dy = If(Senkrecht, 0, d)
-            For Each i In vor
-                i.Verschieben(0, 0, dx, dy)
-            Next
-            For Each i In nach
-                i.Verschieben(dx, dy, -dx, -dy)
-            Next
+            vor.ForEach(Sub(i) i.Verschieben(0, 0, dx, dy))
+            nach.ForEach(Sub(i) i.Verschieben(dx, dy, -dx, -dy))
             Verschieben(dx, dy, 0, 0)
             Return True
         End Function
 
         Friend Overrides Sub Zeichnen(g As Graphics, lc As LayoutControl)
-            Dim farbe = If(AllowHotTrack AndAlso lc.Heiß Is Me, SystemColors.Highlight, Utils.Mischen(lc.BackColor, lc.ForeColor, 0.3))
+            Dim heiß = AllowHotTrack AndAlso lc.Heiß Is Me
             Dim m As New Point(Bereich.X + Bereich.Width \ 2, Bereich.Y + Bereich.Height \ 2)
-            Using p As New SolidBrush(farbe)
-                If lc.Heiß Is Me AndAlso AllowHotTrack Then g.FillRectangle(p, Bereich)
+            Using p As New SolidBrush(If(heiß, SystemColors.Highlight, Utils.Mischen(lc.BackColor, lc.ForeColor, 0.3)))
+                If heiß Then g.FillRectangle(p, Bereich)
                 For k = -2 To 2
                     g.FillRectangle(p, If(Senkrecht, New Rectangle(m.X - 1, m.Y + k * 5 - 1, 2, 2), New Rectangle(m.X + k * 5 - 1, m.Y - 1, 2, 2)))
                 Next
@@ -278,74 +200,48 @@ Namespace DevExpress.XtraLayout
         End Sub
     End Class
 
-    ''' <summary>A group of items, with a frame and caption when GroupBordersVisible.</summary>
     Public Class LayoutControlGroup
         Inherits BaseLayoutItem
-        Private _rahmen As Boolean = True, _einzug As Utils.DefaultBoolean = Utils.DefaultBoolean.Default
 
         Public Sub New()
             Items.Aufgenommen = Sub(i) i.Parent = Me
-            Items.Geändert = AddressOf Melden
         End Sub
 
         Public ReadOnly Property Items As New Utils.Sammlung(Of BaseLayoutItem)
-
-        Public Property GroupBordersVisible As Boolean
-            Get
-                Return _rahmen
-            End Get
-            Set(value As Boolean)
-                _rahmen = value
-                Melden()
-            End Set
-        End Property
-
-        ''' <summary>True: a group without borders still keeps its items 10 px from its edge.</summary>
-        Public Property EnableIndentsWithoutBorders As Utils.DefaultBoolean
-            Get
-                Return _einzug
-            End Get
-            Set(value As Utils.DefaultBoolean)
-                _einzug = value
-                Melden()
-            End Set
-        End Property
+        Public Property GroupBordersVisible As Boolean = True
+        Public Property EnableIndentsWithoutBorders As Utils.DefaultBoolean = Utils.DefaultBoolean.Default
 
         Friend Overrides Function Kinder() As IEnumerable(Of BaseLayoutItem)
             Return Items
         End Function
 
-        Private ReadOnly Property Gerahmt As Boolean
-            Get
-                Return _rahmen AndAlso Not TypeOf Parent Is TabbedControlGroup
-            End Get
-        End Property
-
         Private Function Einzug() As Padding
             If TypeOf Parent Is TabbedControlGroup Then Return Padding.Empty
-            If _rahmen Then Return New Padding(12, If(TextVisible, 30, 12), 12, 12)
-            Return If(_einzug = Utils.DefaultBoolean.True, New Padding(10), Padding.Empty)
+            If GroupBordersVisible Then Return New Padding(12, If(TextVisible, 30, 12), 12, 12)
+            Return If(EnableIndentsWithoutBorders = Utils.DefaultBoolean.True, New Padding(10), Padding.Empty)
         End Function
 
         Friend Overrides Sub Anordnen(r As Rectangle, lc As LayoutControl)
             MyBase.Anordnen(r, lc)
+            Dim texte = Items.OfType(Of LayoutControlItem)()
+            Dim breite = If(texte.Any(), texte.Max(Function(i) i.Gemessen(lc)), 0)
+            For Each i In texte
+                i.Gruppenbreite = breite
+            Next
             Dim e = Einzug()
             Verteilen(Items, New Rectangle(r.X + e.Left, r.Y + e.Top, r.Width - e.Horizontal, r.Height - e.Vertical),
                       New Size(Size.Width - e.Horizontal, Size.Height - e.Vertical), lc)
         End Sub
 
         Friend Overrides Sub Zeichnen(g As Graphics, lc As LayoutControl)
-            If Gerahmt Then
+            If GroupBordersVisible AndAlso Not TypeOf Parent Is TabbedControlGroup Then
                 Dim rahmen As New Rectangle(Bereich.X + 2, Bereich.Y + 2, Bereich.Width - 5, Bereich.Height - 5)
-                Using stift As New Pen(Utils.Mischen(lc.BackColor, lc.ForeColor, 0.3))
+                Using stift As New Pen(Utils.Mischen(lc.BackColor, lc.ForeColor, 0.3)), blass As New SolidBrush(Utils.Mischen(lc.BackColor, lc.ForeColor, 0.07))
                     If TextVisible Then
                         Dim kopf As New Rectangle(rahmen.X, rahmen.Y, rahmen.Width, 24)
-                        Using pinsel As New SolidBrush(Utils.Mischen(lc.BackColor, lc.ForeColor, 0.07))
-                            g.FillRectangle(pinsel, kopf)
-                        End Using
+                        g.FillRectangle(blass, kopf)
                         g.DrawLine(stift, kopf.Left, kopf.Bottom, kopf.Right, kopf.Bottom)
-                        TextRenderer.DrawText(g, Text, lc.Fett, New Rectangle(kopf.X + 8, kopf.Y, kopf.Width - 16, kopf.Height), lc.ForeColor,
-                                              TextFormatFlags.VerticalCenter Or TextFormatFlags.EndEllipsis Or TextFormatFlags.SingleLine Or TextFormatFlags.NoPrefix)
+                        TextRenderer.DrawText(g, Text, lc.Fett, New Rectangle(kopf.X + 8, kopf.Y, kopf.Width - 16, kopf.Height), lc.ForeColor, Utils.Einzeilig)
                     End If
                     g.DrawRectangle(stift, rahmen)
                 End Using
@@ -360,12 +256,10 @@ Namespace DevExpress.XtraLayout
     Public Class TabbedControlGroup
         Inherits BaseLayoutItem
         Private _gewählt As LayoutControlGroup, _index As Integer
-        ''' <summary>The tabs' rectangles, in the order of TabPages.</summary>
-        Friend ReadOnly Köpfe As New List(Of Rectangle)
+        Friend ReadOnly Köpfe As New List(Of Rectangle) ' the tabs, in the order of TabPages
 
         Public Sub New()
             TabPages.Aufgenommen = Sub(i) i.Parent = Me
-            TabPages.Geändert = AddressOf Melden
         End Sub
 
         Public ReadOnly Property TabPages As New Utils.Sammlung(Of BaseLayoutItem)
@@ -378,7 +272,7 @@ Namespace DevExpress.XtraLayout
             Set(value As LayoutControlGroup)
                 _gewählt = value
                 _index = TabPages.IndexOf(value)
-                Melden()
+                LayoutControl?.Neu()
             End Set
         End Property
 
@@ -389,7 +283,7 @@ Namespace DevExpress.XtraLayout
             Set(value As Integer)
                 _gewählt = Nothing
                 _index = value
-                Melden()
+                LayoutControl?.Neu()
             End Set
         End Property
 
@@ -406,9 +300,8 @@ Namespace DevExpress.XtraLayout
                 Köpfe.Add(New Rectangle(x, r.Y + 4, breite, 22))
                 x += breite
             Next
-            Dim gewählt = SelectedTabPage
             For Each p In TabPages
-                If p Is gewählt AndAlso p.Visibility = LayoutVisibility.Always Then
+                If p Is SelectedTabPage AndAlso p.Visibility = LayoutVisibility.Always Then
                     p.Anordnen(New Rectangle(r.X + 12, r.Y + 34, r.Width - 24, r.Height - 46), lc)
                 Else
                     p.Verbergen(lc)
@@ -418,37 +311,33 @@ Namespace DevExpress.XtraLayout
 
         Friend Overrides Sub Zeichnen(g As Graphics, lc As LayoutControl)
             Dim gewählt = SelectedTabPage
-            Using stift As New Pen(Utils.Mischen(lc.BackColor, lc.ForeColor, 0.3)), blass As New SolidBrush(Utils.Mischen(lc.BackColor, lc.ForeColor, 0.07))
+            Using stift As New Pen(Utils.Mischen(lc.BackColor, lc.ForeColor, 0.3)), blass As New SolidBrush(Utils.Mischen(lc.BackColor, lc.ForeColor, 0.07)), hg As New Pen(lc.BackColor)
                 g.DrawRectangle(stift, New Rectangle(Bereich.X + 2, Bereich.Y + 26, Bereich.Width - 5, Bereich.Height - 29))
                 For i = 0 To Köpfe.Count - 1
                     Dim k = Köpfe(i), aktiv = TabPages(i) Is gewählt
                     If Not aktiv Then k.Inflate(0, -2) : k.Offset(0, 2) : g.FillRectangle(blass, k)
                     g.DrawRectangle(stift, k)
-                    If aktiv Then
-                        Using hg As New Pen(lc.BackColor)
-                            g.DrawLine(hg, k.Left + 1, k.Bottom, k.Right - 1, k.Bottom)
-                        End Using
-                    End If
-                    TextRenderer.DrawText(g, TabPages(i).Text, If(aktiv, lc.Fett, lc.Font), k, lc.ForeColor,
-                                          TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter Or TextFormatFlags.SingleLine Or TextFormatFlags.NoPrefix)
+                    If aktiv Then g.DrawLine(hg, k.Left + 1, k.Bottom, k.Right - 1, k.Bottom)
+                    TextRenderer.DrawText(g, TabPages(i).Text, If(aktiv, lc.Fett, lc.Font), k, lc.ForeColor, Utils.Einzeilig Or TextFormatFlags.HorizontalCenter)
                 Next
             End Using
             If gewählt IsNot Nothing AndAlso Not gewählt.Bereich.IsEmpty Then gewählt.Zeichnen(g, lc)
         End Sub
     End Class
 
-    ''' <summary>Places its controls by the layout items under Root and draws labels, group frames, tabs and splitters.</summary>
+    ''' <summary>Places its controls by the items under Root; draws labels, group frames, tabs and splitters.</summary>
     Public Class LayoutControl
         Inherits Control
         Implements ISupportInitialize
+
         Private _root As LayoutControlGroup, _init As Integer, _ordnet As Boolean
         Private _ziehen As SplitterItem, _zugPunkt As Point, _fett As Font
-        ''' <summary>Controls this layout has hidden (on unselected tab pages or in hidden items).</summary>
-        Friend ReadOnly Versteckt As New HashSet(Of Control)
+        Friend ReadOnly Versteckt As New HashSet(Of Control) ' hidden by the layout
         Friend Heiß As SplitterItem
 
         Public Sub New()
             SetStyle(ControlStyles.UserPaint Or ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or ControlStyles.ResizeRedraw, True)
+            SetStyle(ControlStyles.Selectable, False)
         End Sub
 
         Public ReadOnly Property OptionsCustomizationForm As New OptionsCustomizationForm()
@@ -474,27 +363,17 @@ Namespace DevExpress.XtraLayout
         End Property
 
         ''' <summary>Root and every item in it.</summary>
-        Friend Iterator Function Alle() As IEnumerable(Of BaseLayoutItem)
-            If _root Is Nothing Then Return
-            Dim stapel As New Stack(Of BaseLayoutItem)
-            stapel.Push(_root)
-            While stapel.Count > 0
-                Dim i = stapel.Pop()
-                Yield i
-                For Each k In i.Kinder()
-                    stapel.Push(k)
-                Next
-            End While
+        Friend Function Alle() As IEnumerable(Of BaseLayoutItem)
+            Dim unter As Func(Of BaseLayoutItem, IEnumerable(Of BaseLayoutItem)) = Function(i) {i}.Concat(i.Kinder().SelectMany(unter))
+            Return If(_root Is Nothing, Enumerable.Empty(Of BaseLayoutItem)(), unter(_root))
         End Function
 
-        ''' <summary>Lays all items out into the control's client area.</summary>
         Friend Sub Neu()
             If _init > 0 OrElse _root Is Nothing OrElse _ordnet Then Return
             _ordnet = True
             Try
                 Dim r = ClientRectangle
                 If r.Width <= 0 OrElse r.Height <= 0 Then r = New Rectangle(Point.Empty, _root.Size)
-                _root.Maßstab = New SizeF(1, 1)
                 _root.Anordnen(r, Me)
             Finally
                 _ordnet = False
@@ -512,15 +391,14 @@ Namespace DevExpress.XtraLayout
             End Using
         End Sub
 
-        ''' <summary>Gives every item named in the saved layout its saved place, size, visibility and text; then re-places the controls.</summary>
+        ''' <summary>Gives every item named in the saved layout its saved place, size, visibility and text, then re-places the controls.</summary>
         Public Sub RestoreLayoutFromStream(stream As Stream)
-            Dim doc = XDocument.Load(stream)
             Dim nachName As New Dictionary(Of String, BaseLayoutItem)
             For Each i In Alle()
                 If i.Name IsNot Nothing AndAlso Not nachName.ContainsKey(i.Name) Then nachName(i.Name) = i
             Next
             Dim item As BaseLayoutItem = Nothing
-            For Each e In doc.Root.Elements("Item")
+            For Each e In XDocument.Load(stream).Root.Elements("Item")
                 If nachName.TryGetValue(e.@Name, item) Then item.Laden(e)
             Next
             Neu()
@@ -546,6 +424,11 @@ Namespace DevExpress.XtraLayout
             Neu()
         End Sub
 
+        Protected Overrides Sub OnSizeChanged(e As EventArgs)
+            MyBase.OnSizeChanged(e)
+            Neu()
+        End Sub
+
         Protected Overrides Sub OnFontChanged(e As EventArgs)
             _fett = Nothing
             MyBase.OnFontChanged(e)
@@ -554,7 +437,7 @@ Namespace DevExpress.XtraLayout
 
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
             MyBase.OnPaint(e)
-            If _root IsNot Nothing Then _root.Zeichnen(e.Graphics, Me)
+            _root?.Zeichnen(e.Graphics, Me)
         End Sub
 
         Private Function SplitterBei(p As Point) As SplitterItem
@@ -564,14 +447,12 @@ Namespace DevExpress.XtraLayout
         Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
             MyBase.OnMouseDown(e)
             If e.Button <> MouseButtons.Left Then Return
-            For Each t In Alle().OfType(Of TabbedControlGroup)()
-                If t.Bereich.IsEmpty Then Continue For
-                For i = 0 To t.Köpfe.Count - 1
-                    If t.Köpfe(i).Contains(e.Location) Then
-                        t.SelectedTabPage = TryCast(t.TabPages(i), LayoutControlGroup)
-                        Return
-                    End If
-                Next
+            For Each t In Alle().OfType(Of TabbedControlGroup)().Where(Function(x) Not x.Bereich.IsEmpty)
+                Dim i = t.Köpfe.FindIndex(Function(k) k.Contains(e.Location))
+                If i >= 0 Then
+                    t.SelectedTabPage = TryCast(t.TabPages(i), LayoutControlGroup)
+                    Return
+                End If
             Next
             _ziehen = SplitterBei(e.Location)
             _zugPunkt = e.Location
@@ -580,8 +461,7 @@ Namespace DevExpress.XtraLayout
         Protected Overrides Sub OnMouseMove(e As MouseEventArgs)
             MyBase.OnMouseMove(e)
             If _ziehen IsNot Nothing Then
-                Dim senkrecht = _ziehen.Senkrecht
-                Dim d = CInt(If(senkrecht, (e.X - _zugPunkt.X) / _ziehen.Maßstab.Width, (e.Y - _zugPunkt.Y) / _ziehen.Maßstab.Height))
+                Dim d = CInt(If(_ziehen.Senkrecht, (e.X - _zugPunkt.X) / _ziehen.Maßstab.Width, (e.Y - _zugPunkt.Y) / _ziehen.Maßstab.Height))
                 If d <> 0 AndAlso _ziehen.Schieben(d) Then
                     _zugPunkt = e.Location
                     Neu()
