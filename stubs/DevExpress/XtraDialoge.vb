@@ -95,10 +95,10 @@ Namespace DevExpress.XtraWaitForm
             ClientSize = New Size(246, 73)
         End Sub
 
-        ''' <summary>Shows caption, description and a running bar, unless the derived form brings controls of its own.</summary>
+        ''' <summary>Shows caption, description and a running bar.</summary>
         Protected Overrides Sub OnLoad(e As EventArgs)
             _titel.Font = New Font(Font, FontStyle.Bold)
-            If Controls.Count = 0 Then Controls.AddRange({_titel, _beschreibung, New ProgressBar With {.Style = ProgressBarStyle.Marquee, .Bounds = New Rectangle(12, 52, ClientSize.Width - 24, 10)}})
+            Controls.AddRange({_titel, _beschreibung, New ProgressBar With {.Style = ProgressBarStyle.Marquee, .Bounds = New Rectangle(12, 52, ClientSize.Width - 24, 10)}})
             MyBase.OnLoad(e)
         End Sub
 
@@ -132,8 +132,8 @@ Namespace DevExpress.XtraSplashScreen
             _typ = waitFormType
         End Sub
 
-        ''' <summary>Milliseconds the wait form stays after CloseWaitForm. Shared, as the designer sets it on the type.</summary>
-        Public Shared Property ClosingDelay As Integer
+        ''' <summary>Milliseconds the wait form stays after CloseWaitForm.</summary>
+        Public Property ClosingDelay As Integer
 
         Public ReadOnly Property IsSplashFormVisible As Boolean
             Get
