@@ -778,40 +778,35 @@ Partial Public Class frmMain
         e.Cancel = TerminID Is Nothing
     End Sub
 
-    Private Sub btnTerminEinsehen_Click(sender As Object, e As EventArgs) Handles btnTerminEinsehen.Click
-        TerminEinsehen(AusgewählterTermin())
+    ''' <summary>
+    ''' Der Termin einer Aktion: beim Kontextmenü der beim Öffnen gemerkte, bei den Knöpfen der ausgewählte
+    ''' </summary>
+    Private Function TerminDerAktion(sender As Object) As String
+        Return If(TypeOf sender Is ToolStripMenuItem, CStr(cmsFunktionen.Tag), AusgewählterTermin())
+    End Function
+
+    Private Sub TerminEinsehen_Click(sender As Object, e As EventArgs) Handles btnTerminEinsehen.Click
+        TerminEinsehen(TerminDerAktion(sender))
     End Sub
 
-    Private Sub btnTerminBearbeiten_Click(sender As Object, e As EventArgs) Handles btnTerminBearbeiten.Click
-        TerminBearbeiten(AusgewählterTermin())
+    Private Sub TerminBearbeiten_Click(sender As Object, e As EventArgs) Handles btnTerminBearbeiten.Click, tsmiTerminBearbeiten.Click
+        TerminBearbeiten(TerminDerAktion(sender))
     End Sub
 
-    Private Sub tsmiTerminBearbeiten_Click(sender As Object, e As EventArgs) Handles tsmiTerminBearbeiten.Click
-        TerminBearbeiten(CStr(cmsFunktionen.Tag))
+    Private Sub TerminLöschen_Click(sender As Object, e As EventArgs) Handles btnTerminLöschen.Click, tsmiTerminLöschen.Click
+        TerminLöschen(TerminDerAktion(sender))
     End Sub
 
-    Private Sub btnTerminLöschen_Click(sender As Object, e As EventArgs) Handles btnTerminLöschen.Click
-        TerminLöschen(AusgewählterTermin())
+    Private Sub ImManagerÖffnen_Click(sender As Object, e As EventArgs) Handles btnManagerÖffnen.Click, tsmiÖffnen.Click
+        ImManagerÖffnen(TerminDerAktion(sender))
     End Sub
 
-    Private Sub tsmiTerminLöschen_Click(sender As Object, e As EventArgs) Handles tsmiTerminLöschen.Click
-        TerminLöschen(CStr(cmsFunktionen.Tag))
+    Private Sub DetailsAnzeigen_Click(sender As Object, e As EventArgs) Handles tsmiDetails.Click
+        DetailsAnzeigen(TerminDerAktion(sender))
     End Sub
 
-    Private Sub btnManagerÖffnen_Click(sender As Object, e As EventArgs) Handles btnManagerÖffnen.Click
-        ImManagerÖffnen(AusgewählterTermin())
-    End Sub
-
-    Private Sub tsmiÖffnen_Click(sender As Object, e As EventArgs) Handles tsmiÖffnen.Click
-        ImManagerÖffnen(CStr(cmsFunktionen.Tag))
-    End Sub
-
-    Private Sub tsmiDetails_Click(sender As Object, e As EventArgs) Handles tsmiDetails.Click
-        DetailsAnzeigen(CStr(cmsFunktionen.Tag))
-    End Sub
-
-    Private Sub tsmiIcsErstellen_Click(sender As Object, e As EventArgs) Handles tsmiIcsErstellen.Click
-        IcsErstellen(CStr(cmsFunktionen.Tag))
+    Private Sub IcsErstellen_Click(sender As Object, e As EventArgs) Handles tsmiIcsErstellen.Click
+        IcsErstellen(TerminDerAktion(sender))
     End Sub
 
     ''' <summary>

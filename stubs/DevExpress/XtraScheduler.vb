@@ -1,14 +1,4 @@
 ' Stand-in for the DevExpress scheduler controls: own code on top of WinForms, written from the calls in src/frmMain*.vb; only the members the program uses.
-Imports System.Collections.Generic
-Imports System.Collections.ObjectModel
-Imports System.ComponentModel
-Imports System.Data
-Imports System.Drawing
-Imports System.Globalization
-Imports System.IO
-Imports System.Text
-Imports System.Windows.Forms
-Imports System.Xml
 
 Namespace DevExpress.XtraScheduler
 
