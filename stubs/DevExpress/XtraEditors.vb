@@ -295,57 +295,49 @@ Namespace DevExpress.XtraEditors
         End Sub
     End Class
 
-    ''' <summary>DateTimePicker that can be empty: then it shows nothing; Delete or Backspace empties it.</summary>
+    ''' <summary>Text field for a date or a time in the given format; empty means no value. Whatever is typed is taken as
+    ''' soon as it reads as a date or time; on leaving, the field shows the taken value in its format again.</summary>
     Friend Class DatumsFeld
-        Inherits DateTimePicker
-        Private ReadOnly _format As String
-        Private _leer As Boolean, _zeigt As Boolean
+        Inherits MaskedTextBox
+        Private ReadOnly _formate As String()
+        Private _wert As Object, _tippt As Boolean
 
         Friend Event Gewählt As Action(Of Object) ' the user entered a date (Nothing: emptied the field)
 
         Friend Sub New(format As String, nurZeit As Boolean)
-            Me.Format = DateTimePickerFormat.Custom
-            _format = format
-            CustomFormat = format
-            ShowUpDown = nurZeit
+            _formate = If(nurZeit, {format, "H:mm", "HHmm", "%H"}, {format, "d.M.yyyy", "d.M.yy", "yyyy-MM-dd"})
         End Sub
 
         Friend Sub Zeigen(wert As Object)
-            _zeigt = True
-            _leer = wert Is Nothing OrElse CDate(wert) < MinDate OrElse CDate(wert) > MaxDate
-            CustomFormat = If(_leer, " ", _format)
-            Value = If(_leer, Date.Today, CDate(wert))
-            _zeigt = False
+            _wert = wert
+            If _tippt Then Return
+            _tippt = True
+            Text = If(wert Is Nothing, "", CDate(wert).ToString(_formate(0)))
+            _tippt = False
         End Sub
 
-        Public Overrides Property Text As String
-            Get
-                Return If(_leer, "", Value.ToString(_format))
-            End Get
-            Set(value As String)
-                MyBase.Text = value
-            End Set
-        End Property
-
-        Private Sub Melden(wert As Object)
-            _leer = wert Is Nothing
-            CustomFormat = If(_leer, " ", _format)
-            RaiseEvent Gewählt(wert)
+        Protected Overrides Sub OnTextChanged(e As EventArgs)
+            MyBase.OnTextChanged(e)
+            If _tippt Then Return
+            Dim datum As Date
+            _tippt = True
+            Try
+                If Text.Trim() = "" Then
+                    _wert = Nothing
+                ElseIf Date.TryParseExact(Text.Trim(), _formate, Globalization.CultureInfo.CurrentCulture, Globalization.DateTimeStyles.None, datum) Then
+                    _wert = datum
+                Else
+                    Return
+                End If
+                RaiseEvent Gewählt(_wert)
+            Finally
+                _tippt = False
+            End Try
         End Sub
 
-        Protected Overrides Sub OnValueChanged(e As EventArgs)
-            MyBase.OnValueChanged(e)
-            If Not _zeigt Then Melden(Value)
-        End Sub
-
-        Protected Overrides Sub OnCloseUp(e As EventArgs)
-            MyBase.OnCloseUp(e)
-            If _leer Then Melden(Value)
-        End Sub
-
-        Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
-            MyBase.OnKeyDown(e)
-            If e.KeyCode = Keys.Delete OrElse e.KeyCode = Keys.Back Then Melden(Nothing)
+        Protected Overrides Sub OnLeave(e As EventArgs)
+            MyBase.OnLeave(e)
+            Zeigen(_wert)
         End Sub
 
         Friend Shared Function AlsDatum(wert As Object) As Object
@@ -354,13 +346,42 @@ Namespace DevExpress.XtraEditors
         End Function
     End Class
 
-    ''' <summary>Date editor; EditValue is a Date or Nothing (empty).</summary>
-    Public Class DateEdit
+    ''' <summary>Base of DateEdit and TimeEdit: a DatumsFeld; EditValue is a Date or Nothing (empty).</summary>
+    Public MustInherit Class DatumsEdit
         Inherits TextEdit
 
+        Friend Sub New(format As String, nurZeit As Boolean, eigenschaften As Repository.RepositoryItemButtonEdit)
+            MyBase.New(New DatumsFeld(format, nurZeit), eigenschaften)
+        End Sub
+
+        Friend ReadOnly Property Feld As DatumsFeld
+            Get
+                Return DirectCast(Editor, DatumsFeld)
+            End Get
+        End Property
+
+        ''' <summary>EditValue as a Date, Date.MinValue when empty (DateEdit.DateTime, TimeEdit.Time).</summary>
+        Protected Property Datum As Date
+            Get
+                Return If(EditValue Is Nothing, Date.MinValue, CDate(EditValue))
+            End Get
+            Set(value As Date)
+                EditValue = value
+            End Set
+        End Property
+
+        Protected Overrides Function Normalisieren(wert As Object) As Object
+            Return DatumsFeld.AlsDatum(wert)
+        End Function
+    End Class
+
+    ''' <summary>Date editor; EditValue is a Date or Nothing (empty).</summary>
+    Public Class DateEdit
+        Inherits DatumsEdit
+
         Public Sub New()
-            MyBase.New(New DatumsFeld(Globalization.CultureInfo.CurrentCulture.DateTimeFormat.ShortDatePattern, False), New Repository.RepositoryItemDateEdit())
-            AddHandler DirectCast(Editor, DatumsFeld).Gewählt, AddressOf Übernehmen
+            MyBase.New(Globalization.CultureInfo.CurrentCulture.DateTimeFormat.ShortDatePattern, False, New Repository.RepositoryItemDateEdit())
+            AddHandler Feld.Gewählt, AddressOf Übernehmen
             Anzeigen()
         End Sub
 
@@ -372,29 +393,25 @@ Namespace DevExpress.XtraEditors
 
         Public Property DateTime As Date
             Get
-                Return If(EditValue Is Nothing, Date.MinValue, CDate(EditValue))
+                Return Datum
             End Get
             Set(value As Date)
-                EditValue = value
+                Datum = value
             End Set
         End Property
 
-        Protected Overrides Function Normalisieren(wert As Object) As Object
-            Return DatumsFeld.AlsDatum(wert)
-        End Function
-
         Protected Overrides Sub Anzeigen()
-            DirectCast(Editor, DatumsFeld).Zeigen(EditValue)
+            Feld.Zeigen(EditValue)
         End Sub
     End Class
 
     ''' <summary>Time editor (HH:mm); EditValue is a Date whose time of day is shown, the date part is kept.</summary>
     Public Class TimeEdit
-        Inherits TextEdit
+        Inherits DatumsEdit
 
         Public Sub New()
-            MyBase.New(New DatumsFeld("HH:mm", True), New Repository.RepositoryItemTimeEdit())
-            AddHandler DirectCast(Editor, DatumsFeld).Gewählt, Sub(w) Übernehmen(If(w Is Nothing, Nothing, CObj(If(EditValue Is Nothing, Date.Today, CDate(EditValue).Date) + CDate(w).TimeOfDay)))
+            MyBase.New("HH:mm", True, New Repository.RepositoryItemTimeEdit())
+            AddHandler Feld.Gewählt, Sub(w) Übernehmen(If(w Is Nothing, Nothing, CObj(If(EditValue Is Nothing, Date.Today, CDate(EditValue).Date) + CDate(w).TimeOfDay)))
             Anzeigen()
         End Sub
 
@@ -406,19 +423,15 @@ Namespace DevExpress.XtraEditors
 
         Public Property Time As Date
             Get
-                Return If(EditValue Is Nothing, Date.MinValue, CDate(EditValue))
+                Return Datum
             End Get
             Set(value As Date)
-                EditValue = value
+                Datum = value
             End Set
         End Property
 
-        Protected Overrides Function Normalisieren(wert As Object) As Object
-            Return DatumsFeld.AlsDatum(wert)
-        End Function
-
         Protected Overrides Sub Anzeigen()
-            DirectCast(Editor, DatumsFeld).Zeigen(If(EditValue Is Nothing, Nothing, CObj(Date.Today + CDate(EditValue).TimeOfDay)))
+            Feld.Zeigen(If(EditValue Is Nothing, Nothing, CObj(Date.Today + CDate(EditValue).TimeOfDay)))
         End Sub
     End Class
 
