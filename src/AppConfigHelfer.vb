@@ -17,10 +17,16 @@ Friend Module AppConfigHelfer
     End Sub
 
     ''' <summary>
-    ''' Öffnet die Konfigurationsdatei des laufenden Programms frisch von der Platte
+    ''' Die Konfigurationsdatei des laufenden Programms, einmal geöffnet; geschriebene Werte werden in ihr gespeichert
+    ''' und sind danach auch zu lesen (ConfigurationManager.AppSettings behielte unter Mono die alten)
     ''' </summary>
+    Private _Konfiguration As System.Configuration.Configuration
+
     Private Function ÖffneKonfiguration() As System.Configuration.Configuration
-        Return System.Configuration.ConfigurationManager.OpenMappedExeConfiguration(New System.Configuration.ExeConfigurationFileMap With {.ExeConfigFilename = AppDomain.CurrentDomain.SetupInformation.ConfigurationFile}, System.Configuration.ConfigurationUserLevel.None)
+        If _Konfiguration Is Nothing Then
+            _Konfiguration = System.Configuration.ConfigurationManager.OpenMappedExeConfiguration(New System.Configuration.ExeConfigurationFileMap With {.ExeConfigFilename = AppDomain.CurrentDomain.SetupInformation.ConfigurationFile}, System.Configuration.ConfigurationUserLevel.None)
+        End If
+        Return _Konfiguration
     End Function
 
     ''' <summary>
