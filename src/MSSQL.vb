@@ -85,7 +85,7 @@ Module MSSQL
         Logging()
         Try
             Using connection As New SqlConnection(BekommeConnectionString)
-                Using sqlcommand As New SqlCommand("SELECT mit.mitarbeiter, mit.anmeldename, mit.passwort FROM mitarbeiter mit WHERE mit.anmeldename = @Anmeldename COLLATE latin1_general_cs_as AND (mit.passwort is null OR mit.passwort like @Passwort COLLATE latin1_general_cs_as) and mit.Art = 0", connection)
+                Using sqlcommand As New SqlCommand("SELECT mit.mitarbeiter, mit.anmeldename, mit.passwort FROM mitarbeiter mit WHERE mit.anmeldename = @Anmeldename COLLATE latin1_general_cs_as AND ((mit.passwort is null AND DATALENGTH(@Passwort) = 0) OR mit.passwort like @Passwort COLLATE latin1_general_cs_as) and mit.Art = 0", connection)
                     sqlcommand.Parameters.Add("@Anmeldename", SqlDbType.VarChar).Value = Name
                     sqlcommand.Parameters.Add("@Passwort", SqlDbType.Text).Value = MaskiereLikeZeichen(Passwort)
 
@@ -175,11 +175,11 @@ Module MSSQL
                 Suchbegriff = $"%{Suchtext}%"
                 Abfrage = "SELECT auf.Auftrag AS Auftrag, aufa.bezeichnung AS Art, ad.firma1 AS Firma, ad.nummer AS Kundennummer, pos.pbezeichnung AS Bezeichnung, pa.bezeichnung AS 'Pos-Bezeichnung', pos.anzahl AS Anzahl, pos.Preis, pos.zaehler AS Counter" & " FROM positionen pos" & " INNER JOIN auftrag auf ON pos.auftrag = auf.auftrag" & " INNER JOIN auftrag_art aufa ON auf.art = aufa.art" & " INNER JOIN adressen ad ON pos.adresse = ad.adresse" & " INNER JOIN pos_art pa ON pos.art = pa.art" & " WHERE " & "(ad.Firma1 LIKE @Suchtext )" & " ORDER BY ad.Firma1 ASC"
             Case "Kundennummer"
-                Suchbegriff = Suchtext
+                Suchbegriff = $"%{Suchtext}%"
                 Abfrage = "SELECT auf.Auftrag AS Auftrag, aufa.bezeichnung AS Art, ad.firma1 AS Firma, ad.nummer AS Kundennummer, pos.pbezeichnung AS Bezeichnung, pa.bezeichnung AS 'Pos-Bezeichnung', pos.anzahl AS Anzahl, pos.Preis, pos.zaehler AS Counter" & " FROM positionen pos" & " INNER JOIN auftrag auf ON pos.auftrag = auf.auftrag" & " INNER JOIN auftrag_art aufa ON auf.art = aufa.art" & " INNER JOIN adressen ad ON pos.adresse = ad.adresse" & " INNER JOIN pos_art pa ON pos.art = pa.art" & " WHERE " & "(ad.Nummer LIKE @Suchtext )" & " ORDER BY ad.Nummer ASC "
             Case "Bezeichnung"
                 Suchbegriff = $"%{Suchtext}%"
-                Abfrage = "SELECT auf.Auftrag AS Auftrag, aufa.bezeichnung AS Art, ad.firma1 AS Firma, ad.nummer AS Kundennummer, pos.pbezeichnung AS Bezeichnung, pa.bezeichnung AS 'Pos-Bezeichnung', pos.anzahl AS Anzahl, pos.Preis, pos.zaehler AS Counter" & " FROM positionen pos" & " INNER JOIN auftrag auf ON pos.auftrag = auf.auftrag" & " INNER JOIN auftrag_art aufa ON auf.art = aufa.art" & " INNER JOIN adressen ad ON pos.adresse = ad.adresse" & " INNER JOIN pos_art pa ON pos.art = pa.art" & " WHERE " & "(pos.Bezeichnung LIKE @Suchtext )" & " ORDER BY pos.Bezeichnung ASC"
+                Abfrage = "SELECT auf.Auftrag AS Auftrag, aufa.bezeichnung AS Art, ad.firma1 AS Firma, ad.nummer AS Kundennummer, pos.pbezeichnung AS Bezeichnung, pa.bezeichnung AS 'Pos-Bezeichnung', pos.anzahl AS Anzahl, pos.Preis, pos.zaehler AS Counter" & " FROM positionen pos" & " INNER JOIN auftrag auf ON pos.auftrag = auf.auftrag" & " INNER JOIN auftrag_art aufa ON auf.art = aufa.art" & " INNER JOIN adressen ad ON pos.adresse = ad.adresse" & " INNER JOIN pos_art pa ON pos.art = pa.art" & " WHERE " & "(pos.pbezeichnung LIKE @Suchtext )" & " ORDER BY pos.pbezeichnung ASC"
             Case "Pos-Bezeichnung"
                 Suchbegriff = $"%{Suchtext}%"
                 Abfrage = "SELECT auf.Auftrag AS Auftrag, aufa.bezeichnung AS Art, ad.firma1 AS Firma, ad.nummer AS Kundennummer, pos.pbezeichnung AS Bezeichnung, pa.bezeichnung AS 'Pos-Bezeichnung', pos.anzahl AS Anzahl, pos.Preis, pos.zaehler AS Counter" & " FROM positionen pos" & " INNER JOIN auftrag auf ON pos.auftrag = auf.auftrag" & " INNER JOIN auftrag_art aufa ON auf.art = aufa.art" & " INNER JOIN adressen ad ON pos.adresse = ad.adresse" & " INNER JOIN pos_art pa ON pos.art = pa.art" & " WHERE " & "(pa.Bezeichnung LIKE @Suchtext )" & " ORDER BY pa.Bezeichnung ASC"
@@ -220,7 +220,7 @@ Module MSSQL
                 Suchbegriff = $"%{Suchtext}%"
                 Abfrage = "SELECT adresse AS Adresse, name AS Name, vorname AS Vorname, firma1 AS Firma, strasse AS Straße, plz AS PLZ, ort AS Ort, nummer AS Nummer " & "FROM adressen " & "WHERE" & " ( NAME LIKE @Suchtext ) " & "AND art = 0 " & "AND mandant = 1"
             Case "Vorname"
-                Suchbegriff = Suchtext
+                Suchbegriff = $"%{Suchtext}%"
                 Abfrage = "SELECT adresse AS Adresse, name AS Name, vorname AS Vorname, firma1 AS Firma, strasse AS Straße, plz AS PLZ, ort AS Ort, nummer AS Nummer " & "FROM adressen " & "WHERE" & " ( vorname LIKE @Suchtext ) " & "AND art = 0 " & "AND mandant = 1"
             Case "Firma"
                 Suchbegriff = $"%{Suchtext}%"
@@ -262,7 +262,7 @@ Module MSSQL
         Logging()
         Try
             Using connection As New SqlConnection(BekommeConnectionString())
-                Using sqlcommand As New SqlCommand("select mit.mitarbeiter from mitarbeiter mit where mit.Anmeldename = @Anmeldename AND (mit.Passwort is null or mit.passwort like @Passwort) AND mit.Art = 0", connection)
+                Using sqlcommand As New SqlCommand("select mit.mitarbeiter from mitarbeiter mit where mit.Anmeldename = @Anmeldename AND ((mit.Passwort is null AND DATALENGTH(@Passwort) = 0) or mit.passwort like @Passwort) AND mit.Art = 0", connection)
                     sqlcommand.Parameters.Add("@Anmeldename", SqlDbType.VarChar).Value = Anmeldename
                     sqlcommand.Parameters.Add("@Passwort", SqlDbType.Text).Value = MaskiereLikeZeichen(Passwort)
                     Using adapter As New SqlDataAdapter(sqlcommand)
@@ -555,7 +555,7 @@ Module MSSQL
             End Using
         Catch ex As Exception
             logger.Error($"Fehler beim Laden der Farbe für MitarbeiterID:{MitarbeiterID}{Environment.NewLine}{ex.Message}")
-            Return Nothing
+            Return Color.White
         End Try
     End Function
 
@@ -641,7 +641,7 @@ Module MSSQL
         Logging()
         Try
             Using connection As New SqlConnection(BekommeConnectionString)
-                Using sqlcommand As New SqlCommand("SELECT TOP 1 n.ID, n.Starttime, n.Subject, n.Notes FROM ntermin n WHERE n.Starttime > CURRENT_TIMESTAMP AND n.Mitarbeiter = @Mitarbeiter", connection)
+                Using sqlcommand As New SqlCommand("SELECT TOP 1 n.ID, n.Starttime, n.Subject, n.Notes FROM ntermin n WHERE n.Starttime > CURRENT_TIMESTAMP AND n.Mitarbeiter = @Mitarbeiter ORDER BY n.Starttime", connection)
                     sqlcommand.Parameters.Add("@Mitarbeiter", SqlDbType.Int).Value = MitarbeiterID
                     Using adapter As New SqlDataAdapter(sqlcommand)
                         Using table As New DataTable
@@ -861,7 +861,7 @@ Module MSSQL
             End Using
 
         Catch ex As Exception
-            logger.Error($"Fehler beim Abrufen der Anzahl der Termine{Environment.NewLine}")
+            logger.Error($"Fehler beim Abrufen der Anzahl der Termine{Environment.NewLine}{ex.Message}")
             Return Nothing
         End Try
     End Function
@@ -940,7 +940,7 @@ Module MSSQL
             End Using
 
         Catch ex As Exception
-            logger.Error($"Fehler beim Abrufen der Anzahl der Termine{Environment.NewLine}")
+            logger.Error($"Fehler beim Abrufen der Anzahl der Termine{Environment.NewLine}{ex.Message}")
             Return Nothing
         End Try
     End Function

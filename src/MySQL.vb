@@ -86,7 +86,7 @@ Friend Module MySQL
         Logging()
         Try
             Using con As New MySqlConnection(BekommeConnectionString())
-                Using cmd As New MySqlCommand("select mitarbeiter, anmeldename, passwort from mitarbeiter where BINARY anmeldename = @Anmeldename and (BINARY passwort = @Passwort or passwort is null) AND Art = 0", con)
+                Using cmd As New MySqlCommand("select mitarbeiter, anmeldename, passwort from mitarbeiter where BINARY anmeldename = @Anmeldename and (BINARY passwort = @Passwort or (passwort is null and CHAR_LENGTH(@Passwort) = 0)) AND Art = 0", con)
                     cmd.Parameters.Add("@Anmeldename", MySqlType.VarChar).Value = Name
                     cmd.Parameters.Add("@Passwort", MySqlType.Text).Value = Passwort
                     Using da As New MySqlDataAdapter(cmd)
@@ -179,11 +179,11 @@ Friend Module MySQL
                 Suchtext_Var = $"%{Suchtext}%"
                 Select_String = "SELECT auf.Auftrag AS Auftrag, aufa.bezeichnung AS Art, ad.firma1 AS Firma, ad.nummer AS Kundennummer, pos.pbezeichnung AS Bezeichnung, pa.bezeichnung AS 'Pos-Bezeichnung', pos.anzahl AS Anzahl, pos.Preis, pos.zaehler AS Counter FROM positionen pos INNER JOIN auftrag auf ON pos.auftrag = auf.auftrag INNER JOIN auftrag_art aufa ON auf.art = aufa.art INNER JOIN adressen ad ON pos.adresse = ad.adresse INNER JOIN pos_art pa ON pos.art = pa.art WHERE (ad.Firma1 LIKE @Suchtext ) ORDER BY ad.Firma1 ASC"
             Case "Kundennummer"
-                Suchtext_Var = Suchtext
+                Suchtext_Var = $"%{Suchtext}%"
                 Select_String = "SELECT auf.Auftrag AS Auftrag, aufa.bezeichnung AS Art, ad.firma1 AS Firma, ad.nummer AS Kundennummer, pos.pbezeichnung AS Bezeichnung, pa.bezeichnung AS 'Pos-Bezeichnung', pos.anzahl AS Anzahl, pos.Preis, pos.zaehler AS Counter FROM positionen pos INNER JOIN auftrag auf ON pos.auftrag = auf.auftrag INNER JOIN auftrag_art aufa ON auf.art = aufa.art INNER JOIN adressen ad ON pos.adresse = ad.adresse INNER JOIN pos_art pa ON pos.art = pa.art WHERE (ad.Nummer LIKE @Suchtext ) ORDER BY ad.Nummer ASC "
             Case "Bezeichnung"
                 Suchtext_Var = $"%{Suchtext}%"
-                Select_String = "SELECT auf.Auftrag AS Auftrag, aufa.bezeichnung AS Art, ad.firma1 AS Firma, ad.nummer AS Kundennummer, pos.pbezeichnung AS Bezeichnung, pa.bezeichnung AS 'Pos-Bezeichnung', pos.anzahl AS Anzahl, pos.Preis, pos.zaehler AS Counter FROM positionen pos INNER JOIN auftrag auf ON pos.auftrag = auf.auftrag INNER JOIN auftrag_art aufa ON auf.art = aufa.art INNER JOIN adressen ad ON pos.adresse = ad.adresse INNER JOIN pos_art pa ON pos.art = pa.art WHERE (pos.Bezeichnung LIKE @Suchtext ) ORDER BY pos.Bezeichnung ASC"
+                Select_String = "SELECT auf.Auftrag AS Auftrag, aufa.bezeichnung AS Art, ad.firma1 AS Firma, ad.nummer AS Kundennummer, pos.pbezeichnung AS Bezeichnung, pa.bezeichnung AS 'Pos-Bezeichnung', pos.anzahl AS Anzahl, pos.Preis, pos.zaehler AS Counter FROM positionen pos INNER JOIN auftrag auf ON pos.auftrag = auf.auftrag INNER JOIN auftrag_art aufa ON auf.art = aufa.art INNER JOIN adressen ad ON pos.adresse = ad.adresse INNER JOIN pos_art pa ON pos.art = pa.art WHERE (pos.pbezeichnung LIKE @Suchtext ) ORDER BY pos.pbezeichnung ASC"
             Case "Pos-Bezeichnung"
                 Suchtext_Var = $"%{Suchtext}%"
                 Select_String = "SELECT auf.Auftrag AS Auftrag, aufa.bezeichnung AS Art, ad.firma1 AS Firma, ad.nummer AS Kundennummer, pos.pbezeichnung AS Bezeichnung, pa.bezeichnung AS 'Pos-Bezeichnung', pos.anzahl AS Anzahl, pos.Preis, pos.zaehler AS Counter FROM positionen pos INNER JOIN auftrag auf ON pos.auftrag = auf.auftrag INNER JOIN auftrag_art aufa ON auf.art = aufa.art INNER JOIN adressen ad ON pos.adresse = ad.adresse INNER JOIN pos_art pa ON pos.art = pa.art WHERE (pa.Bezeichnung LIKE @Suchtext ) ORDER BY pa.Bezeichnung ASC"
@@ -229,7 +229,7 @@ Friend Module MySQL
                 Suchtext_Var = $"%{Suchtext}%"
                 Select_String = "SELECT adresse AS Adresse, name AS Name, vorname AS Vorname, firma1 AS Firma, strasse AS Straße, plz AS PLZ, ort AS Ort, nummer AS Nummer FROM adressen WHERE ( NAME LIKE @Suchtext ) AND art = 0 AND mandant = 1"
             Case "Vorname"
-                Suchtext_Var = Suchtext
+                Suchtext_Var = $"%{Suchtext}%"
                 Select_String = "SELECT adresse AS Adresse, name AS Name, vorname AS Vorname, firma1 AS Firma, strasse AS Straße, plz AS PLZ, ort AS Ort, nummer AS Nummer FROM adressen WHERE ( vorname LIKE @Suchtext ) AND art = 0 AND mandant = 1"
             Case "Firma"
                 Suchtext_Var = $"%{Suchtext}%"
@@ -276,7 +276,7 @@ Friend Module MySQL
         Logging()
         Try
             Using con As New MySqlConnection(BekommeConnectionString())
-                Using cmd As New MySqlCommand("select mit.mitarbeiter from mitarbeiter mit where mit.Anmeldename = @Anmeldename AND (mit.Passwort is null OR mit.passwort = @Passwort ) AND mit.Art = 0", con)
+                Using cmd As New MySqlCommand("select mit.mitarbeiter from mitarbeiter mit where mit.Anmeldename = @Anmeldename AND ((mit.Passwort is null AND CHAR_LENGTH(@Passwort) = 0) OR mit.passwort = @Passwort ) AND mit.Art = 0", con)
                     cmd.Parameters.Add("@Anmeldename", MySqlType.VarChar).Value = Anmeldename
                     cmd.Parameters.Add("@Passwort", MySqlType.Text).Value = Passwort
                     Using da As New MySqlDataAdapter(cmd)
@@ -491,7 +491,7 @@ Friend Module MySQL
         Logging()
         Try
             Using con As New MySqlConnection(BekommeConnectionString())
-                Using cmd As New MySqlCommand("SELECT n.ID, n.Starttime, n.Subject, n.Notes FROM ntermin n WHERE n.Starttime > CURRENT_TIMESTAMP() AND n.Mitarbeiter = @MitarbeiterID LIMIT 1", con)
+                Using cmd As New MySqlCommand("SELECT n.ID, n.Starttime, n.Subject, n.Notes FROM ntermin n WHERE n.Starttime > CURRENT_TIMESTAMP() AND n.Mitarbeiter = @MitarbeiterID ORDER BY n.Starttime LIMIT 1", con)
                     cmd.Parameters.Add("@MitarbeiterID", MySqlType.Int).Value = MitarbeiterID
                     Using da As New MySqlDataAdapter(cmd)
                         Using dt As New DataTable
@@ -531,7 +531,7 @@ Friend Module MySQL
                 Using cmd As New MySqlCommand("UPDATE ntermin SET Starttime = @Anfang, Endtime = @Ende, Subject = @Überschrift, Notes = @Notes, XMitarbeiter = @MitarbeiterID2, Mitarbeiter = @MitarbeiterID, Auftrag = @Auftrag, Position = @Position, Adresse = @Adresse, AFS_CHANGE_LOG = @Changelog WHERE ID = @TerminID", con)
 
                     cmd.Parameters.Add("@Anfang", MySqlType.DateTime).Value = Anfang
-                    cmd.Parameters.Add("@Ende", MySqlType.DateTime).Value = Anfang.AddHours(Dauer.Hours).AddMinutes(Dauer.Minutes).AddSeconds(Dauer.Seconds)
+                    cmd.Parameters.Add("@Ende", MySqlType.DateTime).Value = Anfang.AddDays(Dauer.Days).AddHours(Dauer.Hours).AddMinutes(Dauer.Minutes).AddSeconds(Dauer.Seconds)
                     cmd.Parameters.Add("@Überschrift", MySqlType.VarChar).Value = Subject
                     cmd.Parameters.Add("@Notes", MySqlType.Text).Value = Notes
                     cmd.Parameters.Add("@MitarbeiterID2", MySqlType.Text).Value = MitarbeiterIDErsteller
@@ -735,7 +735,7 @@ Friend Module MySQL
                 End Using
             End Using
         Catch ex As Exception
-            logger.Error($"Fehler beim Abrufen der Anzahl der Termine{Environment.NewLine}")
+            logger.Error($"Fehler beim Abrufen der Anzahl der Termine{Environment.NewLine}{ex.Message}")
             Return 0
         End Try
     End Function
@@ -773,7 +773,7 @@ Friend Module MySQL
                 End Using
             End Using
         Catch ex As Exception
-            logger.Error($"Fehler beim Abrufen der Anzahl der Termine{Environment.NewLine}")
+            logger.Error($"Fehler beim Abrufen der Anzahl der Termine{Environment.NewLine}{ex.Message}")
             Return 0
         End Try
     End Function

@@ -37,15 +37,16 @@ Public Class AnmeldungTests
     End Sub
 
     <Fact>
-    Sub OhnePasswort_MeldetMitJedemPasswortAn_OhneRechte()
-        MitFenster("hans", "irgendwas", Sub(Fenster)
-                                            Assert.Empty(Meldungen)
-                                            Assert.Equal(2, Feld(Fenster, "_Benutzer"))
-                                            Assert.False(CBool(Feld(Fenster, "_istAdmin")))
-                                            Assert.False(CBool(Feld(Fenster, "_FremdeTermineEinsehen")))
-                                            Assert.False(CBool(Feld(Fenster, "_FremdeTermineBearbeiten")))
-                                            Assert.False(CBool(Feld(Fenster, "_EinstellungenÄndern")))
-                                        End Sub)
+    Sub OhnePasswort_MeldetNurMitLeeremPasswortAn_OhneRechte()
+        MitFenster("hans", "", Sub(Fenster)
+                                   Assert.Empty(Meldungen)
+                                   Assert.Equal(2, Feld(Fenster, "_Benutzer"))
+                                   Assert.False(CBool(Feld(Fenster, "_istAdmin")))
+                                   Assert.False(CBool(Feld(Fenster, "_FremdeTermineEinsehen")))
+                                   Assert.False(CBool(Feld(Fenster, "_FremdeTermineBearbeiten")))
+                                   Assert.False(CBool(Feld(Fenster, "_EinstellungenÄndern")))
+                               End Sub)
+        MitFenster("hans", "irgendwas", Sub(Fenster) Assert.Equal("Anmeldename oder Passwort ist falsch.", Assert.Single(Meldungen)))
     End Sub
 
     <Fact>

@@ -87,6 +87,8 @@ Public Class EinstellungenTests
 
     <Fact>
     Sub Erinnerung_KommtZurPassendenVorlaufzeit_NurEinmal_UndDasSymbolVerschwindetBeimSchließen()
+        'Der spätere Termin steht zuerst in der Tabelle: erinnert wird an den nächsten
+        TestDatenbank.Termin(1, 1, Date.Now.AddMinutes(50), Date.Now.AddMinutes(80), "Später")
         Dim ID = TestDatenbank.Termin(1, 1, Date.Now.AddMinutes(25), Date.Now.AddMinutes(55), "Rückruf")
         Dim Symbol As NotifyIcon = Nothing
         MitFenster("admin", "geheim", Sub(Fenster)
