@@ -433,7 +433,7 @@ Friend Module MySQL
                     cmd.Parameters.Add("@Mitarbeiter2", MySqlType.Text).Value = Convert.ToString(MitarbeiterIDErsteller)
                     cmd.Parameters.Add("@Mitarbeiter", MySqlType.Int).Value = MitarbeiterID
                     cmd.Parameters.Add("@Notes", MySqlType.Text).Value = Notes
-                    cmd.Parameters.Add("@Changelog", SqlDbType.Text).Value = $"{DateTime.Now.ToString("dd.MM.yyyy")} create by {Environment.UserName} on {Environment.MachineName}"
+                    cmd.Parameters.Add("@Changelog", MySqlType.Text).Value = $"{DateTime.Now.ToString("dd.MM.yyyy")} create by {Environment.UserName} on {Environment.MachineName}"
                     Select Case Art
                         Case frmMain.Art.Auftrag
                             cmd.Parameters.Add("@Auftrag", MySqlType.Int).Value = Auftrag

@@ -128,10 +128,6 @@ Namespace Devart.Data.MySql
             Return Neu(name, ziel)
         End Function
 
-        Public Function Add(name As String, typ As SqlDbType) As MySqlParameter
-            Return Neu(name, If(typ = SqlDbType.Int, MySqlConnector.MySqlDbType.Int32, MySqlConnector.MySqlDbType.Text))
-        End Function
-
         Private Function Neu(name As String, typ As MySqlConnector.MySqlDbType) As MySqlParameter
             Dim p As New MySqlParameter(name, typ)
             Liste.Add(p)

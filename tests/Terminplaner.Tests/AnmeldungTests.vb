@@ -1,5 +1,5 @@
 ''' <summary>
-''' Start und Anmeldung (Job 1), Wahl des Datenmoduls (Job 11)
+''' Start und Anmeldung, Wahl des Datenmoduls
 ''' </summary>
 Public Class AnmeldungTests
 

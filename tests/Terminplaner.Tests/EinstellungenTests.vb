@@ -1,5 +1,5 @@
 ''' <summary>
-''' Reiter "Einstellungen" (Job 8) und der Hintergrund: Erinnerungen, Infobereich (Job 10)
+''' Reiter "Einstellungen" und der Hintergrund: Erinnerungen, Infobereich
 ''' </summary>
 Public Class EinstellungenTests
 

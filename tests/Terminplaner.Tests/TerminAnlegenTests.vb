@@ -1,5 +1,5 @@
 ''' <summary>
-''' Reiter "Termin Anlegen": Suche (Job 2), Termine anlegen und ändern (Job 3), E-Mail (Job 9)
+''' Reiter "Termin Anlegen": Suche, Termine anlegen und ändern, E-Mail
 ''' </summary>
 Public Class TerminAnlegenTests
 

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Reiter "Termine einsehen": Scheduler (Job 4), Aktionen (Job 5), Termine suchen (Job 6), Einrichten (Job 7)
+''' Reiter "Termine einsehen": Scheduler, Aktionen, Termine suchen, Einrichten
 ''' </summary>
 Public Class TermineEinsehenTests
 
